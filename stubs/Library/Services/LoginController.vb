@@ -1,0 +1,34 @@
+' Stand-in for the TALMEBEX Login Controller module: its login service, which reads the signed-in
+' user's agency and clinic from User.xml.
+Imports System.IO
+Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
+Imports TALMEBEX.LoginController.Interface.Services
+
+Namespace TALMEBEX.LoginController.Interface.Services
+
+    Public Interface ILoginService
+        Function GetUserApplicationSetting() As cUserApplicationSettings
+    End Interface
+
+End Namespace
+
+Namespace TALMEBEX.LoginController.Services
+
+    Public Class LoginService
+        Implements ILoginService
+
+        Private ReadOnly _file As String
+
+        Public Sub New(dataFolder As String)
+            Me._file = Path.Combine(dataFolder, "User.xml")
+        End Sub
+
+        ''' <summary>The signed-in user's LAID and ClinicID.</summary>
+        Public Function GetUserApplicationSetting() As cUserApplicationSettings Implements ILoginService.GetUserApplicationSetting
+            Dim user = XDocument.Load(Me._file).Root
+            Return New cUserApplicationSettings With {.LAID = New Guid(user.@LAID), .ClinicID = New Guid(user.@ClinicID)}
+        End Function
+
+    End Class
+
+End Namespace

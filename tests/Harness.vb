@@ -1,0 +1,179 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+Imports System.Xml.Linq
+Imports Microsoft.Practices.CompositeUI.EventBroker
+Imports TALMEBEX.Infrastructure.Interface
+Imports TALMEBEX.Shell
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program as a user does: the shell stand-in over a copy of the stub data, started with the
+''' module, driven on one UI thread. Modal windows a step opens are answered in order by handlers.
+''' </summary>
+Friend Class Session
+    Implements IDisposable
+
+    Private Shared ReadOnly _work As New BlockingCollection(Of Action)
+    Private Shared ReadOnly _uiThread As Thread = StartUiThread()
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Public ReadOnly Shell As ShellForm
+    Public ReadOnly Statuses As New List(Of String)
+
+    ''' <summary>
+    ''' Runs a test's steps on the UI thread, where every session lives, and rethrows their failure.
+    ''' </summary>
+    Public Shared Sub Run(ByVal steps As Action)
+        Dim failure As Exception = Nothing
+        Using done As New ManualResetEventSlim()
+            _work.Add(Sub()
+                          Try
+                              steps()
+                          Catch ex As Exception
+                              failure = ex
+                          End Try
+                          done.Set()
+                      End Sub)
+            done.Wait()
+        End Using
+        If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    Private Shared Function StartUiThread() As Thread
+        Dim thread As New Thread(Sub()
+                                     For Each work As Action In _work.GetConsumingEnumerable()
+                                         work()
+                                     Next
+                                 End Sub) With {.IsBackground = True}
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        Return thread
+    End Function
+
+    ''' <summary>
+    ''' Opens the shell with the module over a fresh copy of the data; editUser may change the signed-in user first.
+    ''' </summary>
+    Public Sub New(Optional ByVal editUser As Action(Of XElement) = Nothing)
+        Directory.CreateDirectory(Folder)
+        For Each file As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data"))
+            IO.File.Copy(file, Path.Combine(Folder, Path.GetFileName(file)))
+        Next
+        If editUser IsNot Nothing Then
+            Dim user As XElement = XElement.Load(Path.Combine(Folder, "User.xml"))
+            editUser(user)
+            user.Save(Path.Combine(Folder, "User.xml"))
+        End If
+        Shell = New ShellForm(Folder)
+        Shell.RootWorkItem.Items.Add(Me)
+        Shell.Show()
+        Application.DoEvents()
+    End Sub
+
+    <EventSubscription("StatusUpdate")> _
+    Public Sub OnStatusUpdate(ByVal sender As Object, ByVal e As EventArgs(Of String))
+        Statuses.Add(e.Data)
+    End Sub
+
+    ''' <summary>
+    ''' The named control of the shell, the screen or the open pop-up.
+    ''' </summary>
+    Public Function Find(Of T As Control)(ByVal name As String) As T
+        For Each form As Form In Application.OpenForms
+            Dim found As Control() = form.Controls.Find(name, True)
+            If found.Length > 0 Then Return CType(found(0), T)
+        Next
+        Throw New ArgumentException("no control " & name)
+    End Function
+
+    Public Function Grid() As DataGridView
+        Return Find(Of DataGridView)("grdSerializedInventoryItems")
+    End Function
+
+    ''' <summary>
+    ''' The serial numbers of the grid's rows, in order.
+    ''' </summary>
+    Public Function Serials() As String()
+        Return Grid().Rows.Cast(Of DataGridViewRow)().Select(Function(row) CStr(row.Cells("colProductSerialNr").Value)).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The messages the shell shows ("ShowMessages").
+    ''' </summary>
+    Public Function Messages() As String()
+        Return Find(Of ListBox)("lstMessages").Items.Cast(Of String)().ToArray()
+    End Function
+
+    Public Sub Click(ByVal name As String)
+        Find(Of Button)(name).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Picks the entry of a drop-down whose text starts with text, as a user does.
+    ''' </summary>
+    Public Sub Choose(ByVal name As String, ByVal text As String)
+        Dim combo As ComboBox = Find(Of ComboBox)(name)
+        combo.SelectedIndex = Enumerable.Range(0, combo.Items.Count).First(Function(i) combo.GetItemText(combo.Items(i)).StartsWith(text))
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, New Object() {System.EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Types value into a grid cell and leaves the cell, as a user does.
+    ''' </summary>
+    Public Shared Sub Type(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As String, ByVal value As Object)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        grid.BeginEdit(True)
+        grid.CurrentCell.Value = value
+        grid.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Runs steps while answering, in order, each modal window they open: a handler gets the window.
+    ''' </summary>
+    Public Shared Sub Answering(ByVal steps As Action, ParamArray handlers As Action(Of Form)())
+        Watch(New Queue(Of Action(Of Form))(handlers), New HashSet(Of Form))
+        steps()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Each handler gets a timer of its own, since the previous handler may still be inside its window.
+    ''' </summary>
+    Private Shared Sub Watch(ByVal handlers As Queue(Of Action(Of Form)), ByVal seen As HashSet(Of Form))
+        If handlers.Count = 0 Then Return
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f))
+                                   If dialog Is Nothing Then Return
+                                   timer.Dispose()
+                                   seen.Add(dialog)
+                                   Dim handler As Action(Of Form) = handlers.Dequeue()
+                                   Watch(handlers, seen)
+                                   handler(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' A handler that presses the message box button with the given text and keeps the box's caption.
+    ''' </summary>
+    Public Shared Function Press(ByVal button As String, Optional ByVal captions As List(Of String) = Nothing) As Action(Of Form)
+        Return Sub(box)
+                   If captions IsNot Nothing Then captions.Add(box.Text)
+                   box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+               End Sub
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Shell.Dispose()
+        Application.DoEvents()
+        Directory.Delete(Folder, True)
+    End Sub
+
+End Class
