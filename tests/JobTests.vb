@@ -6,10 +6,13 @@ Imports Xunit
 Public Class JobTests
 
     <Fact>
-    Public Sub J01_OpenShowsTheInventoryInCirculationForTheFirstAgencyAndClinic()
+    Public Sub J01_OpenAsksForAClinicThenShowsItsInventoryInCirculation()
         Session.Run(Sub()
                         Using s As New Session()
                             Assert.Equal(New String() {"Getting Serialized Inventory...", "Ready"}, s.Statuses.ToArray())
+                            Assert.Equal(New String() {"Clinic is required when a Local Agency is selected."}, s.Messages())
+                            Assert.Empty(s.Serials())
+                            s.Choose("cboClinics", "0101")
                             Assert.Equal(New String() {"SN-1001", "SN-1002"}, s.Serials())
                             Dim grid As DataGridView = s.Grid()
                             Assert.Equal("New", grid.Rows(0).Cells("colStatus").Value)

@@ -1,6 +1,6 @@
 ' Stand-in for the data binding of the .NET Framework's Windows Forms, which the host program runs on
-' Windows: under Mono the shell brings four of its rules into Mono's BindingSource and CurrencyManager,
-' so the module's designer code binds as it does there.
+' Windows: under Mono the shell brings its rules into Mono's BindingSource, CurrencyManager and grid
+' cells, so the module's designer code binds and shows its data as it does there.
 Imports System.ComponentModel
 Imports System.Reflection
 Imports HarmonyLib
@@ -16,10 +16,16 @@ Friend Module MonoBinding
         Patch(harmony, GetType(BindingSource), "ResetDataMemberIfInvalid", NameOf(KeepDesignerDataMember))
         Patch(harmony, GetType(BindingSource), "ResetList", NameOf(EmptyListOfMemberType))
         Patch(harmony, GetType(CurrencyManager), "ListChangedHandler", NameOf(KeepPositionInList))
+        Patch(harmony, GetType(DataGridViewLinkCell), "Clone", NameOf(CloneUseColumnText), True)
+        Patch(harmony, GetType(DataGridViewComboBoxCell), "GetFormattedValue", NameOf(ShowDisplayMember), True)
     End Sub
 
-    Private Sub Patch(ByVal harmony As Harmony, ByVal type As Type, ByVal method As String, ByVal prefix As String)
-        harmony.Patch(type.GetMethod(method, _private Or BindingFlags.Public), New HarmonyMethod(GetType(MonoBinding).GetMethod(prefix, BindingFlags.Static Or BindingFlags.NonPublic)))
+    ''' <summary>
+    ''' Runs fix before the method (a prefix returning False skips the method), or after it.
+    ''' </summary>
+    Private Sub Patch(ByVal harmony As Harmony, ByVal type As Type, ByVal method As String, ByVal fix As String, Optional ByVal after As Boolean = False)
+        Dim fixMethod As New HarmonyMethod(GetType(MonoBinding).GetMethod(fix, BindingFlags.Static Or BindingFlags.NonPublic))
+        harmony.Patch(type.GetMethod(method, _private Or BindingFlags.Public), If(after, Nothing, fixMethod), If(after, fixMethod, Nothing))
     End Sub
 
     ''' <summary>
@@ -59,5 +65,27 @@ Friend Module MonoBinding
         End If
         Return True
     End Function
+
+    ''' <summary>
+    ''' A link cell cloned from the column's template keeps UseColumnTextForLinkValue.
+    ''' </summary>
+    Private Sub CloneUseColumnText(ByVal __instance As DataGridViewLinkCell, ByVal __result As Object)
+        CType(__result, DataGridViewLinkCell).UseColumnTextForLinkValue = __instance.UseColumnTextForLinkValue
+    End Sub
+
+    ''' <summary>
+    ''' A combo box cell shows the DisplayMember of the item whose ValueMember holds the cell's value.
+    ''' </summary>
+    Private Sub ShowDisplayMember(ByVal __instance As DataGridViewComboBoxCell, ByVal value As Object, ByRef __result As Object)
+        Dim items As IList = TryCast(__instance.DataSource, IList)
+        If items Is Nothing OrElse String.IsNullOrEmpty(__instance.ValueMember) Then Return
+        For Each item As Object In items
+            Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(item)
+            If Object.Equals(properties(__instance.ValueMember).GetValue(item), value) Then
+                __result = properties(__instance.DisplayMember).GetValue(item)
+                Return
+            End If
+        Next
+    End Sub
 
 End Module

@@ -19,6 +19,7 @@ Namespace TALMEBEX.Infrastructure.Layout
         Protected Friend WithEvents lblModifiedUser As Label
 
         Public Sub New()
+            Me.FormBorderStyle = FormBorderStyle.None
             Me.txtFocus = New TextBox With {.Name = "txtFocus", .Location = New Point(-200, 0), .TabStop = False}
             Me.lblModifiedUser = New Label With {.Name = "lblModifiedUser", .AutoSize = True,
                 .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left, .Location = New Point(12, Me.ClientSize.Height - 16)}

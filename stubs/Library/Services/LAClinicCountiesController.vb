@@ -27,8 +27,8 @@ Namespace TALMEBEX.LAClinicCountiesController.Interface.Services
 
     Public Interface ILocalAgencyService
         Function GetLocalAgency(id As Guid) As cLocalAgency
-        Function GetMyLocalAgencies(addBlank As Boolean, forView As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency)
-        Function GetLocalAgencies(addBlank As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency)
+        Function GetMyLocalAgencies(addBlank As Boolean, blankClinics As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency)
+        Function GetLocalAgencies(addBlank As Boolean, blankClinics As Boolean) As ClientList(Of cLocalAgency)
         Function GetClinics() As ClientList(Of cClinicList)
     End Interface
 
@@ -38,7 +38,7 @@ Namespace TALMEBEX.LAClinicCountiesController.Services
 
     ''' <summary>
     ''' Serves the local agencies and clinics of LocalAgencies.xml; the signed-in user's agencies come from
-    ''' User.xml (Agency elements marked View and/or Update). Agencies with Status "D" are inactive.
+    ''' User.xml. Agencies with Status "D" are inactive.
     ''' </summary>
     Public Class LocalAgencyService
         Implements ILocalAgencyService
@@ -51,40 +51,48 @@ Namespace TALMEBEX.LAClinicCountiesController.Services
 
         ''' <summary>The agency with that ID, or Nothing.</summary>
         Public Function GetLocalAgency(id As Guid) As cLocalAgency Implements ILocalAgencyService.GetLocalAgency
-            Return Me.GetLocalAgencies(False, False).FirstOrDefault(Function(a) a.ID = id)
+            Return Me.Read(False, False, False).FirstOrDefault(Function(a) a.ID = id)
         End Function
 
-        ''' <summary>The user's agencies marked View (forView True) or Update (forView False).</summary>
-        Public Function GetMyLocalAgencies(addBlank As Boolean, forView As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency) Implements ILocalAgencyService.GetMyLocalAgencies
-            Dim mine = XDocument.Load(Path.Combine(Me._dataFolder, "User.xml")).Root.Elements("Agency").Where(Function(a) CBool(If(forView, a.@View, a.@Update))).Select(Function(a) New Guid(a.@ID)).ToList()
+        ''' <summary>The agencies assigned to the user (the Agency elements of User.xml).</summary>
+        Public Function GetMyLocalAgencies(addBlank As Boolean, blankClinics As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency) Implements ILocalAgencyService.GetMyLocalAgencies
+            Dim mine = XDocument.Load(Path.Combine(Me._dataFolder, "User.xml")).Root.Elements("Agency").Select(Function(a) New Guid(a.@ID)).ToList()
             Dim result As New ClientList(Of cLocalAgency)
-            For Each agency In Me.GetLocalAgencies(addBlank, activeOnly)
+            For Each agency In Me.Read(addBlank, blankClinics, activeOnly)
                 If agency.ID = Guid.Empty OrElse mine.Contains(agency.ID) Then result.Add(agency)
             Next
             Return result
         End Function
 
-        ''' <summary>Every agency with its clinics; addBlank puts a blank first agency with no clinics.</summary>
-        Public Function GetLocalAgencies(addBlank As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency) Implements ILocalAgencyService.GetLocalAgencies
-            Dim result As New ClientList(Of cLocalAgency)
-            If addBlank Then result.Add(New cLocalAgency)
-            For Each element In XDocument.Load(Path.Combine(Me._dataFolder, "LocalAgencies.xml")).Root.Elements("LocalAgency")
-                If activeOnly AndAlso element.@Status = "D" Then Continue For
-                Dim agency As New cLocalAgency With {.ID = New Guid(element.@ID), .LocalAgency_FFID_Name = element.@FFID & " - " & element.@Name}
-                For Each clinic In element.Elements("Clinic")
-                    agency.cClinicListList.Add(New cClinicList With {.ID = New Guid(clinic.@ID), .LA_ID = agency.ID,
-                        .FFClinicID = clinic.@FFID, .FFLocalAgencyID = element.@FFID, .ClinicFFID_ClinicName = clinic.@FFID & " - " & clinic.@Name})
-                Next
-                result.Add(agency)
-            Next
-            Return result
+        Public Function GetLocalAgencies(addBlank As Boolean, blankClinics As Boolean) As ClientList(Of cLocalAgency) Implements ILocalAgencyService.GetLocalAgencies
+            Return Me.Read(addBlank, blankClinics, False)
         End Function
 
         ''' <summary>Every clinic of every agency.</summary>
         Public Function GetClinics() As ClientList(Of cClinicList) Implements ILocalAgencyService.GetClinics
             Dim result As New ClientList(Of cClinicList)
-            For Each agency In Me.GetLocalAgencies(False, False)
+            For Each agency In Me.Read(False, False, False)
                 agency.cClinicListList.ForEach(AddressOf result.Add)
+            Next
+            Return result
+        End Function
+
+        ''' <summary>
+        ''' The agencies with their clinics. addBlank puts a blank first agency with no clinics; blankClinics
+        ''' a blank first clinic ("no clinic") in each agency's list; activeOnly leaves out Status "D".
+        ''' </summary>
+        Private Function Read(addBlank As Boolean, blankClinics As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency)
+            Dim result As New ClientList(Of cLocalAgency)
+            If addBlank Then result.Add(New cLocalAgency)
+            For Each element In XDocument.Load(Path.Combine(Me._dataFolder, "LocalAgencies.xml")).Root.Elements("LocalAgency")
+                If activeOnly AndAlso element.@Status = "D" Then Continue For
+                Dim agency As New cLocalAgency With {.ID = New Guid(element.@ID), .LocalAgency_FFID_Name = element.@FFID & " - " & element.@Name}
+                If blankClinics Then agency.cClinicListList.Add(New cClinicList With {.LA_ID = agency.ID})
+                For Each clinic In element.Elements("Clinic")
+                    agency.cClinicListList.Add(New cClinicList With {.ID = New Guid(clinic.@ID), .LA_ID = agency.ID,
+                        .FFClinicID = clinic.@FFID, .FFLocalAgencyID = element.@FFID, .ClinicFFID_ClinicName = clinic.@FFID & " - " & clinic.@Name})
+                Next
+                result.Add(agency)
             Next
             Return result
         End Function
