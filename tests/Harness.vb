@@ -55,23 +55,35 @@ Friend Class Session
     End Function
 
     ''' <summary>
-    ''' Opens the shell with the module over a fresh copy of the data; editUser may change the signed-in user first.
+    ''' Opens the shell with the module over a fresh copy of the data, which edit may change first.
     ''' </summary>
-    Public Sub New(Optional ByVal editUser As Action(Of XElement) = Nothing)
+    Public Sub New(Optional ByVal edit As Action(Of String) = Nothing)
         Directory.CreateDirectory(Folder)
         For Each file As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data"))
             IO.File.Copy(file, Path.Combine(Folder, Path.GetFileName(file)))
         Next
-        If editUser IsNot Nothing Then
-            Dim user As XElement = XElement.Load(Path.Combine(Folder, "User.xml"))
-            editUser(user)
-            user.Save(Path.Combine(Folder, "User.xml"))
-        End If
+        If edit IsNot Nothing Then edit(Folder)
         Shell = New ShellForm(Folder)
         Shell.RootWorkItem.Items.Add(Me)
         Shell.Show()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>
+    ''' Changes a data file of a folder.
+    ''' </summary>
+    Public Shared Sub Edit(ByVal folder As String, ByVal file As String, ByVal change As Action(Of XElement))
+        Dim root As XElement = XElement.Load(Path.Combine(folder, file))
+        change(root)
+        root.Save(Path.Combine(folder, file))
+    End Sub
+
+    ''' <summary>
+    ''' What the operations server stores, read back as the server does.
+    ''' </summary>
+    Public Function Stored() As TALMEBEX.Services.Operations.BusinessObjects.SerializedInventoryDatasetEntity
+        Return New TALMEBEX.OperationProxyService.Services.OperationProxyService(Path.Combine(Folder, "SerializedInventory.xml")).GetSerializedInventory()
+    End Function
 
     <EventSubscription("StatusUpdate")> _
     Public Sub OnStatusUpdate(ByVal sender As Object, ByVal e As EventArgs(Of String))
@@ -118,17 +130,45 @@ Friend Class Session
     Public Sub Choose(ByVal name As String, ByVal text As String)
         Dim combo As ComboBox = Find(Of ComboBox)(name)
         combo.SelectedIndex = Enumerable.Range(0, combo.Items.Count).First(Function(i) combo.GetItemText(combo.Items(i)).StartsWith(text))
-        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(combo, New Object() {System.EventArgs.Empty})
+        Raise(combo, "OnSelectionChangeCommitted", System.EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Raises a control's event as the user's mouse or keys would, through its protected On... method.
+    ''' </summary>
+    Public Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As System.EventArgs)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, New Object() {e})
         Application.DoEvents()
     End Sub
 
     ''' <summary>
-    ''' Types value into a grid cell and leaves the cell, as a user does.
+    ''' Clicks the History link of a grid row; inPopup works in the pop-up window, more answers what it opens.
+    ''' </summary>
+    Public Sub OpenHistory(ByVal row As Integer, ByVal inPopup As Action(Of Form), ParamArray more As Action(Of Form)())
+        Dim grid As DataGridView = Me.Grid()
+        grid.CurrentCell = grid.Rows(row).Cells("colHistory")
+        Answering(Sub() Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(grid.Columns("colHistory").Index, row)), {inPopup}.Concat(more).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' The named control of a window.
+    ''' </summary>
+    Public Shared Function Part(Of T As Control)(ByVal window As Form, ByVal name As String) As T
+        Return CType(window.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Enters value in a grid cell's editor (typed in a text box, picked in a drop-down) and leaves the cell.
     ''' </summary>
     Public Shared Sub Type(ByVal grid As DataGridView, ByVal row As Integer, ByVal column As String, ByVal value As Object)
         grid.CurrentCell = grid.Rows(row).Cells(column)
         grid.BeginEdit(True)
-        grid.CurrentCell.Value = value
+        If TypeOf grid.EditingControl Is ComboBox Then
+            CType(grid.EditingControl, ComboBox).SelectedValue = value
+        Else
+            grid.EditingControl.Text = CStr(value)
+        End If
+        grid.NotifyCurrentCellDirty(True)
         grid.EndEdit()
         Application.DoEvents()
     End Sub

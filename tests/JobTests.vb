@@ -1,9 +1,12 @@
+Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
 ''' One test a job of shared/JOBS.md, through the shell stand-in and the module start.
 ''' </summary>
 Public Class JobTests
+
+    Private Shared ReadOnly SN1001 As New Guid("5e000000-0000-0000-0000-000000000001")
 
     <Fact>
     Public Sub J01_OpenAsksForAClinicThenShowsItsInventoryInCirculation()
@@ -15,11 +18,197 @@ Public Class JobTests
                             s.Choose("cboClinics", "0101")
                             Assert.Equal(New String() {"SN-1001", "SN-1002"}, s.Serials())
                             Dim grid As DataGridView = s.Grid()
-                            Assert.Equal("New", grid.Rows(0).Cells("colStatus").Value)
+                            Assert.Equal(New Object() {"New", "Breast Pumps", "Hospital Grade", "01", "0101", "Purchased"},
+                                         {"colStatus", "colCategory", "colType", "colLAID", "colClinicID", "colOriginCd"}.Select(Function(c) grid.Rows(0).Cells(c).FormattedValue).ToArray())
                             Assert.Equal("Issued", grid.Rows(1).Cells("colStatus").Value)
-                            Assert.Equal("0101", grid.Rows(0).Cells("colClinicID").Value)
                             Assert.Equal("01 - County Health", s.Find(Of ComboBox)("cboLocalAgency").Text)
                             Assert.True(s.Find(Of Button)("btnSave").Enabled)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J02_FiltersByClinicStatusCategoryAndType()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0102")
+                            Assert.Equal(New String() {"SN-1003"}, s.Serials())
+                            s.Find(Of RadioButton)("rdoAll").PerformClick()
+                            Assert.Equal(New String() {"SN-1003", "SN-1004"}, s.Serials())
+                            s.Choose("cboTimeStudyPeriod", "Scales")
+                            Assert.Equal(New String() {"SN-1004"}, s.Serials())
+                            s.Choose("cboFilterByType", "Adult Scale")
+                            Assert.Empty(s.Serials())
+                            s.Choose("cboFilterByType", "Infant Scale")
+                            Assert.Equal(New String() {"SN-1004"}, s.Serials())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J03_SearchFindsTheExactSerialNumberInAnyClinic()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Find(Of TextBox)("txtSerialNo").Text = "SN-2002"
+                            s.Click("btnSearch")
+                            Assert.Equal(New String() {"SN-2002"}, s.Serials())
+                            Assert.Empty(s.Messages())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J04_AddRowTakesTheSelectionAndJoinsTheList()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            s.Choose("cboTimeStudyPeriod", "Breast")
+                            s.Choose("cboFilterByType", "Manual")
+                            s.Click("btnAddRow")
+                            Dim grid As DataGridView = s.Grid()
+                            Assert.Equal(1, grid.RowCount)
+                            Assert.Equal(New Object() {"01", "0101", "Breast Pumps", "Manual"},
+                                         {"colLAID", "colClinicID", "colCategory", "colType"}.Select(Function(c) grid.Rows(0).Cells(c).FormattedValue).ToArray())
+                            Session.Type(grid, 0, "colProductSerialNr", "SN-9001")
+                            s.Choose("cboFilterByType", "")
+                            Assert.Equal(New String() {"SN-1001", "SN-1002", "SN-9001"}, s.Serials())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J05_CopyAddsTheCurrentRowAsANewItem()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            Dim grid As DataGridView = s.Grid()
+                            grid.CurrentCell = grid.Rows(0).Cells("colInv")
+                            s.Click("btnCopy")
+                            Assert.Equal(New String() {"SN-1001", "SN-1002", "SN-1001"}, s.Serials())
+                            Assert.Equal(New Object() {"INV-0001", "", "Breast Pumps", "Hospital Grade", "01", "0101", "Purchased"},
+                                         {"colInv", "colStatus", "colCategory", "colType", "colLAID", "colClinicID", "colOriginCd"}.Select(Function(c) grid.Rows(2).Cells(c).FormattedValue).ToArray())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J06_RetireRetiresTheShownItemsThatAreNotIssued()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            Dim grid As DataGridView = s.Grid()
+                            grid.CurrentCell = grid.Rows(0).Cells("colInv")
+                            Dim captions As New List(Of String)
+                            Session.Answering(Sub() s.Click("btnRetire"), Session.Press("Yes", captions))
+                            Assert.Equal(New String() {"Retire Confirmation"}, captions.ToArray())
+                            Assert.Equal(New Object() {"Retired", "Issued"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("colStatus").Value).ToArray())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J07_ADuplicateSerialNumberIsReportedAndLocksTheFilters()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            Session.Type(s.Grid(), 0, "colProductSerialNr", "sn-1002 ")
+                            Assert.Equal(New String() {"Serial Number already exists. Duplicate records are not allowed."}, s.Messages())
+                            Assert.True(s.Find(Of TextBox)("txtSerialNo").ReadOnly)
+                            Assert.False(s.Find(Of Button)("btnSearch").Enabled)
+                            Session.Type(s.Grid(), 0, "colProductSerialNr", "SN-1001")
+                            Assert.Empty(s.Messages())
+                            Assert.True(s.Find(Of Button)("btnSearch").Enabled)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J08_HistoryPopUpShowsTheItemAndItsHistory()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0102")
+                            Dim shown As New List(Of Object)
+                            s.OpenHistory(0, Sub(window)
+                                                 shown.AddRange({"Label1", "Label2", "Label3", "lblModifiedUser"}.Select(Function(n) Session.Part(Of Label)(window, n).Text))
+                                                 Dim history As DataGridView = Session.Part(Of DataGridView)(window, "grdItemHistory")
+                                                 shown.AddRange(history.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("colTransactionType").FormattedValue))
+                                                 Session.Part(Of Button)(window, "btnClose").PerformClick()
+                                             End Sub)
+                            Assert.Equal(New Object() {"SN-1003", "Breast Pumps", "Single User", "jsmith", "Returned", "Issued", "New"}, shown.ToArray())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J09_EditingHistoryValidatesAddedRowsAndRemovesStoredOnes()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0102")
+                            Dim seen As New List(Of Object)
+                            s.OpenHistory(0, Sub(window)
+                                                 Dim history As DataGridView = Session.Part(Of DataGridView)(window, "grdItemHistory")
+                                                 Dim status As Label = Session.Part(Of Label)(window, "lblBaseStatus")
+                                                 Session.Part(Of Button)(window, "btnAddRow").PerformClick()
+                                                 Application.DoEvents()
+                                                 seen.Add(status.Text)
+                                                 seen.Add(Session.Part(Of Button)(window, "btnClose").Enabled)
+                                                 Session.Type(history, 3, "colTransactionType", "REPR")
+                                                 seen.Add(status.Text)
+                                                 history.CurrentCell = history.Rows(0).Cells("CommentDataGridViewTextBoxColumn")
+                                                 Session.Answering(Sub() Session.Part(Of Button)(window, "btnRemoveRow").PerformClick(), Session.Press("Yes"))
+                                                 seen.Add(history.RowCount)
+                                                 Session.Part(Of Button)(window, "btnClose").PerformClick()
+                                             End Sub)
+                            Assert.Equal(New Object() {"9001Transaction is required.", False, "", 3}, seen.ToArray())
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J10_ClosingThePopUpBringsTheNewestEntryToTheScreen()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            s.OpenHistory(0, Sub(window)
+                                                 Session.Part(Of Button)(window, "btnAddRow").PerformClick()
+                                                 Application.DoEvents()
+                                                 Session.Type(Session.Part(Of DataGridView)(window, "grdItemHistory"), 1, "colTransactionType", "REPR")
+                                                 Session.Part(Of Button)(window, "btnClose").PerformClick()
+                                             End Sub)
+                            Assert.Equal("In Repair", s.Grid().Rows(0).Cells("colStatus").Value)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J11_SaveSendsTheChangeToTheOperationsServer()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            Session.Type(s.Grid(), 0, "colInv", "12345")
+                            s.Statuses.Clear()
+                            s.Click("btnSave")
+                            Assert.Equal(New String() {"Saving Serialized Inventory ...", "Ready"}, s.Statuses.ToArray())
+                            Assert.Equal("12345", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
+                            Assert.Equal(New String() {"SN-1001", "SN-1002"}, s.Serials())
+                            Assert.Equal("New", s.Grid().Rows(0).Cells("colStatus").Value)
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J12_CloseAsksToSaveAndCancelKeepsTheScreen()
+        Session.Run(Sub()
+                        Using s As New Session()
+                            s.Choose("cboClinics", "0101")
+                            Session.Type(s.Grid(), 0, "colInv", "12345")
+                            Dim captions As New List(Of String)
+                            Session.Answering(Sub() s.Click("btnClose"), Session.Press("Cancel", captions))
+                            Assert.True(s.Shell.Visible)
+                            Session.Answering(Sub() s.Click("btnClose"), Session.Press("No", captions))
+                            Assert.False(s.Shell.Visible)
+                            Assert.Equal(New String() {"Save Confirmation", "Save Confirmation"}, captions.ToArray())
+                            Assert.Equal("INV-0001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
                         End Using
                     End Sub)
     End Sub

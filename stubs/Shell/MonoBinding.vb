@@ -16,8 +16,11 @@ Friend Module MonoBinding
         Patch(harmony, GetType(BindingSource), "ResetDataMemberIfInvalid", NameOf(KeepDesignerDataMember))
         Patch(harmony, GetType(BindingSource), "ResetList", NameOf(EmptyListOfMemberType))
         Patch(harmony, GetType(CurrencyManager), "ListChangedHandler", NameOf(KeepPositionInList))
+        Patch(harmony, GetType(BindingSource), "AddNew", NameOf(MakeNewItemCurrent), True)
+        Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(FirstRowFollowsPosition), True)
         Patch(harmony, GetType(DataGridViewLinkCell), "Clone", NameOf(CloneUseColumnText), True)
         Patch(harmony, GetType(DataGridViewComboBoxCell), "GetFormattedValue", NameOf(ShowDisplayMember), True)
+        Patch(harmony, GetType(DataGridViewComboBoxCell), "ParseFormattedValue", NameOf(StoreValueMember))
     End Sub
 
     ''' <summary>
@@ -44,12 +47,21 @@ Friend Module MonoBinding
     End Function
 
     ''' <summary>
-    ''' A Type data source with a DataMember lists nothing yet, typed as the member's items.
+    ''' A DataMember whose list cannot be had yet (over a Type data source, or a parent list with no
+    ''' current item) lists nothing, typed as the member's items, so the bound columns find their properties.
     ''' </summary>
     Private Function EmptyListOfMemberType(ByVal __instance As BindingSource, ByVal ___is_initialized As Boolean) As Boolean
+        Dim member As String = __instance.DataMember
+        If Not ___is_initialized OrElse String.IsNullOrEmpty(member) Then Return True
         Dim source As Type = TryCast(__instance.DataSource, Type)
-        If Not ___is_initialized OrElse source Is Nothing OrElse String.IsNullOrEmpty(__instance.DataMember) Then Return True
-        Dim memberType As Type = source.GetProperty(__instance.DataMember).PropertyType
+        Dim memberType As Type
+        If source IsNot Nothing Then
+            memberType = source.GetProperty(member).PropertyType
+        ElseIf ListBindingHelper.GetList(__instance.DataSource, member) Is Nothing Then
+            memberType = ListBindingHelper.GetListItemProperties(__instance.DataSource).Find(member, True).PropertyType
+        Else
+            Return True
+        End If
         Dim item As PropertyInfo = memberType.GetProperty("Item", New Type() {GetType(Integer)})
         Dim list As Object = Activator.CreateInstance(GetType(BindingList(Of )).MakeGenericType(If(item Is Nothing, memberType, item.PropertyType)))
         GetType(BindingSource).GetMethod("SetList", _private).Invoke(__instance, New Object() {list})
@@ -67,6 +79,23 @@ Friend Module MonoBinding
     End Function
 
     ''' <summary>
+    ''' The item AddNew adds becomes the current one.
+    ''' </summary>
+    Private Sub MakeNewItemCurrent(ByVal __instance As BindingSource, ByVal __result As Object)
+        __instance.Position = __instance.IndexOf(__result)
+    End Sub
+
+    ''' <summary>
+    ''' A grid without a current cell takes the row added at the list's position as its current row.
+    ''' </summary>
+    Private Sub FirstRowFollowsPosition(ByVal __instance As DataGridView, ByVal args As ListChangedEventArgs)
+        Dim manager As BindingManagerBase = __instance.BindingContext(__instance.DataSource, __instance.DataMember)
+        If args.ListChangedType = ListChangedType.ItemAdded AndAlso __instance.CurrentCell Is Nothing AndAlso manager.Position = args.NewIndex Then
+            GetType(DataGridView).GetMethod("OnListPositionChanged", _private).Invoke(__instance, New Object() {manager, EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>
     ''' A link cell cloned from the column's template keeps UseColumnTextForLinkValue.
     ''' </summary>
     Private Sub CloneUseColumnText(ByVal __instance As DataGridViewLinkCell, ByVal __result As Object)
@@ -77,15 +106,30 @@ Friend Module MonoBinding
     ''' A combo box cell shows the DisplayMember of the item whose ValueMember holds the cell's value.
     ''' </summary>
     Private Sub ShowDisplayMember(ByVal __instance As DataGridViewComboBoxCell, ByVal value As Object, ByRef __result As Object)
-        Dim items As IList = TryCast(__instance.DataSource, IList)
-        If items Is Nothing OrElse String.IsNullOrEmpty(__instance.ValueMember) Then Return
-        For Each item As Object In items
-            Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(item)
-            If Object.Equals(properties(__instance.ValueMember).GetValue(item), value) Then
-                __result = properties(__instance.DisplayMember).GetValue(item)
-                Return
-            End If
-        Next
+        Dim column As DataGridViewComboBoxColumn = TryCast(__instance.OwningColumn, DataGridViewComboBoxColumn)
+        Dim item As Object = FindItem(column, column?.ValueMember, value)
+        If item IsNot Nothing Then __result = TypeDescriptor.GetProperties(item)(column.DisplayMember).GetValue(item)
     End Sub
+
+    ''' <summary>
+    ''' A combo box cell takes the ValueMember of the item whose DisplayMember the user picked.
+    ''' </summary>
+    Private Function StoreValueMember(ByVal __instance As DataGridViewComboBoxCell, ByVal formattedValue As Object, ByRef __result As Object) As Boolean
+        Dim column As DataGridViewComboBoxColumn = TryCast(__instance.OwningColumn, DataGridViewComboBoxColumn)
+        Dim item As Object = FindItem(column, column?.DisplayMember, formattedValue)
+        If item Is Nothing Then Return True
+        __result = TypeDescriptor.GetProperties(item)(column.ValueMember).GetValue(item)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The first item of the column's data source whose member equals value, or Nothing. The column's, as
+    ''' Mono gives a data source set on the column to new cells only.
+    ''' </summary>
+    Private Function FindItem(ByVal column As DataGridViewComboBoxColumn, ByVal member As String, ByVal value As Object) As Object
+        Dim items As IList = TryCast(column?.DataSource, IList)
+        If items Is Nothing OrElse String.IsNullOrEmpty(column.ValueMember) OrElse String.IsNullOrEmpty(column.DisplayMember) Then Return Nothing
+        Return items.Cast(Of Object)().FirstOrDefault(Function(item) Object.Equals(TypeDescriptor.GetProperties(item)(member).GetValue(item), value))
+    End Function
 
 End Module
