@@ -225,7 +225,10 @@ Namespace TALMEBEX.Infrastructure.Control
                     formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
                 Dim text As String = CStr(formattedValue).Trim()
                 If text.Length = 0 AndAlso Me.Column.CanBeNull Then Return Nothing
-                Return Date.Parse(text)
+                ' The same day keeps the value's time of day, which the format does not show.
+                Dim day As Date = Date.Parse(text)
+                If TypeOf Me.Value Is Date AndAlso CDate(Me.Value).Date = day Then Return Me.Value
+                Return day
             End Function
         End Class
     End Class

@@ -44,6 +44,9 @@ Namespace TALMEBEX.LAClinicCountiesController.Services
         Implements ILocalAgencyService
 
         Private ReadOnly _dataFolder As String
+        Private ReadOnly _agencies As New Dictionary(Of Boolean, List(Of cLocalAgency))
+        Private ReadOnly _inactive As New HashSet(Of Guid)
+        Private ReadOnly _blank As New cLocalAgency
 
         Public Sub New(dataFolder As String)
             Me._dataFolder = dataFolder
@@ -79,22 +82,32 @@ Namespace TALMEBEX.LAClinicCountiesController.Services
 
         ''' <summary>
         ''' The agencies with their clinics. addBlank puts a blank first agency with no clinics; blankClinics
-        ''' a blank first clinic ("no clinic") in each agency's list; activeOnly leaves out Status "D".
+        ''' a blank first clinic ("no clinic") in each agency's list; activeOnly leaves out Status "D". The file
+        ''' is read once for each blankClinics, so every call hands out the same agency objects.
         ''' </summary>
         Private Function Read(addBlank As Boolean, blankClinics As Boolean, activeOnly As Boolean) As ClientList(Of cLocalAgency)
+            If Not Me._agencies.ContainsKey(blankClinics) Then Me._agencies(blankClinics) = Me.Load(blankClinics)
             Dim result As New ClientList(Of cLocalAgency)
-            If addBlank Then result.Add(New cLocalAgency)
+            If addBlank Then result.Add(Me._blank)
+            For Each agency In Me._agencies(blankClinics)
+                If Not (activeOnly AndAlso Me._inactive.Contains(agency.ID)) Then result.Add(agency)
+            Next
+            Return result
+        End Function
+
+        Private Function Load(blankClinics As Boolean) As List(Of cLocalAgency)
+            Dim agencies As New List(Of cLocalAgency)
             For Each element In XDocument.Load(Path.Combine(Me._dataFolder, "LocalAgencies.xml")).Root.Elements("LocalAgency")
-                If activeOnly AndAlso element.@Status = "D" Then Continue For
                 Dim agency As New cLocalAgency With {.ID = New Guid(element.@ID), .LocalAgency_FFID_Name = element.@FFID & " - " & element.@Name}
+                If element.@Status = "D" Then Me._inactive.Add(agency.ID)
                 If blankClinics Then agency.cClinicListList.Add(New cClinicList With {.LA_ID = agency.ID})
                 For Each clinic In element.Elements("Clinic")
                     agency.cClinicListList.Add(New cClinicList With {.ID = New Guid(clinic.@ID), .LA_ID = agency.ID,
                         .FFClinicID = clinic.@FFID, .FFLocalAgencyID = element.@FFID, .ClinicFFID_ClinicName = clinic.@FFID & " - " & clinic.@Name})
                 Next
-                result.Add(agency)
+                agencies.Add(agency)
             Next
-            Return result
+            Return agencies
         End Function
 
     End Class
