@@ -190,6 +190,8 @@ Public Class JobTests
                             s.Click("btnSave")
                             Assert.Equal(New String() {"Saving Serialized Inventory ...", "Ready"}, s.Statuses.ToArray())
                             Assert.Equal("12345", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
+                            Dim cache = CType(s.Shell.RootWorkItem.Services.Get(Of TALMEBEX.CacheConfigController.Interface.Services.ICacheConfigService)(), TALMEBEX.CacheConfigController.Services.CacheConfigService)
+                            Assert.Equal("12345", cache.Items.First(Function(i) i.ID = SN1001).InventoryNr)
                             Assert.Equal(New String() {"SN-1001", "SN-1002"}, s.Serials())
                             Assert.Equal("New", s.Grid().Rows(0).Cells("colStatus").Value)
                         End Using
