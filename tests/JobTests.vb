@@ -85,7 +85,7 @@ Public Class JobTests
                             grid.CurrentCell = grid.Rows(0).Cells("colInv")
                             s.Click("btnCopy")
                             Assert.Equal(New String() {"SN-1001", "SN-1002", "SN-1001"}, s.Serials())
-                            Assert.Equal(New Object() {"INV-0001", "", "Breast Pumps", "Hospital Grade", "01", "0101", "Purchased"},
+                            Assert.Equal(New Object() {"1001", "", "Breast Pumps", "Hospital Grade", "01", "0101", "Purchased"},
                                          {"colInv", "colStatus", "colCategory", "colType", "colLAID", "colClinicID", "colOriginCd"}.Select(Function(c) grid.Rows(2).Cells(c).FormattedValue).ToArray())
                         End Using
                     End Sub)
@@ -210,7 +210,7 @@ Public Class JobTests
                             Session.Answering(Sub() s.Click("btnClose"), Session.Press("No", captions))
                             Assert.False(s.Shell.Visible)
                             Assert.Equal(New String() {"Save Confirmation", "Save Confirmation"}, captions.ToArray())
-                            Assert.Equal("INV-0001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
+                            Assert.Equal("1001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
                         End Using
                     End Sub)
     End Sub

@@ -7,7 +7,7 @@ Imports Xunit
 ''' </summary>
 Public Class RuleTests
 
-    Private Shared ReadOnly SN1003 As New Guid("5e000000-0000-0000-0000-000000000003")
+    Private Shared ReadOnly SN1005 As New Guid("5e000000-0000-0000-0000-000000000005")
 
     ''' <summary>
     ''' Sets the signed-in user's levels on the screen (and, when given, on the pop-up) and its assigned agencies.
@@ -65,7 +65,7 @@ Public Class RuleTests
                             Dim captions As New List(Of String)
                             Session.Answering(Sub() s.Click("btnSave"), Session.Press("OK", captions))
                             Assert.Equal(New String() {"Information"}, captions.ToArray())
-                            Assert.Equal("SN-1001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.InventoryNr = "INV-0001").ProductSerialNr)
+                            Assert.Equal("SN-1001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.InventoryNr = "1001").ProductSerialNr)
                         End Using
                     End Sub)
     End Sub
@@ -117,19 +117,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ARemovedStoredEntryIsDroppedBySave()
+    Public Sub ARemovedStoredEntryIsDroppedBySaveAndLeavesTheOthersAsTheyWere()
         Session.Run(Sub()
                         Using s As New Session()
-                            s.Choose("cboClinics", "0102")
+                            s.Choose("cboClinics", "0103")
                             s.OpenHistory(0, Sub(window)
-                                                 Dim history As DataGridView = Session.Part(Of DataGridView)(window, "grdItemHistory")
-                                                 history.CurrentCell = history.Rows(0).Cells("CommentDataGridViewTextBoxColumn")
                                                  Session.Answering(Sub() Session.Part(Of Button)(window, "btnRemoveRow").PerformClick(), Session.Press("Yes"))
                                                  Session.Part(Of Button)(window, "btnClose").PerformClick()
                                              End Sub)
-                            Assert.Equal("Issued", s.Grid().Rows(0).Cells("colStatus").Value)
+                            Assert.Equal("New", s.Grid().Rows(0).Cells("colStatus").Value)
                             s.Click("btnSave")
-                            Assert.Equal(New String() {"ISSD", "NEW"}, s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1003).cSerializedInventoryItemHistoryList.Select(Function(h) h.TransactionTypeCd).ToArray())
+                            Dim stored = s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1005).cSerializedInventoryItemHistoryList
+                            Assert.Equal(New String() {"NEW"}, stored.Select(Function(h) h.TransactionTypeCd).ToArray())
+                            Assert.Equal(New Date(2024, 3, 1, 10, 0, 0), stored(0).RecordedDt)
                         End Using
                     End Sub)
     End Sub

@@ -17,6 +17,7 @@ Friend Module MonoBinding
         Patch(harmony, GetType(BindingSource), "ResetList", NameOf(EmptyListOfMemberType))
         Patch(harmony, GetType(CurrencyManager), "ListChangedHandler", NameOf(KeepPositionInList))
         Patch(harmony, GetType(BindingSource), "AddNew", NameOf(MakeNewItemCurrent), True)
+        Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(DropEditOfDeletedRow))
         Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(FirstRowFollowsPosition), True)
         Patch(harmony, GetType(DataGridViewLinkCell), "Clone", NameOf(CloneUseColumnText), True)
         Patch(harmony, GetType(DataGridViewComboBoxCell), "GetFormattedValue", NameOf(ShowDisplayMember), True)
@@ -83,6 +84,16 @@ Friend Module MonoBinding
     ''' </summary>
     Private Sub MakeNewItemCurrent(ByVal __instance As BindingSource, ByVal __result As Object)
         __instance.Position = __instance.IndexOf(__result)
+    End Sub
+
+    ''' <summary>
+    ''' A grid editing the row of an item the list deletes drops the edit, so that its editor is not
+    ''' written into the row that takes the deleted one's place.
+    ''' </summary>
+    Private Sub DropEditOfDeletedRow(ByVal __instance As DataGridView, ByVal args As ListChangedEventArgs)
+        If args.ListChangedType = ListChangedType.ItemDeleted AndAlso __instance.IsCurrentCellInEditMode AndAlso __instance.CurrentCell.RowIndex = args.NewIndex Then
+            __instance.CancelEdit()
+        End If
     End Sub
 
     ''' <summary>
