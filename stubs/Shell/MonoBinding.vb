@@ -17,7 +17,8 @@ Friend Module MonoBinding
         Patch(harmony, GetType(BindingSource), "ResetList", NameOf(EmptyListOfMemberType))
         Patch(harmony, GetType(CurrencyManager), "ListChangedHandler", NameOf(KeepPositionInList))
         Patch(harmony, GetType(BindingSource), "AddNew", NameOf(MakeNewItemCurrent), True)
-        Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(DropEditOfDeletedRow))
+        Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(DropEditOnDelete))
+        Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(DropEditOnDelete), True)
         Patch(harmony, GetType(DataGridView), "OnListChanged", NameOf(FirstRowFollowsPosition), True)
         Patch(harmony, GetType(DataGridViewLinkCell), "Clone", NameOf(CloneUseColumnText), True)
         Patch(harmony, GetType(DataGridViewComboBoxCell), "GetFormattedValue", NameOf(ShowDisplayMember), True)
@@ -87,13 +88,12 @@ Friend Module MonoBinding
     End Sub
 
     ''' <summary>
-    ''' A grid editing the row of an item the list deletes drops the edit, so that its editor is not
-    ''' written into the row that takes the deleted one's place.
+    ''' A grid editing while the list deletes an item drops the edit, before the row goes and again
+    ''' after (Mono begins an edit on the next row meanwhile), so that no editor is written into the
+    ''' row that moves under it.
     ''' </summary>
-    Private Sub DropEditOfDeletedRow(ByVal __instance As DataGridView, ByVal args As ListChangedEventArgs)
-        If args.ListChangedType = ListChangedType.ItemDeleted AndAlso __instance.IsCurrentCellInEditMode AndAlso __instance.CurrentCell.RowIndex = args.NewIndex Then
-            __instance.CancelEdit()
-        End If
+    Private Sub DropEditOnDelete(ByVal __instance As DataGridView, ByVal args As ListChangedEventArgs)
+        If args.ListChangedType = ListChangedType.ItemDeleted AndAlso __instance.IsCurrentCellInEditMode Then __instance.CancelEdit()
     End Sub
 
     ''' <summary>
