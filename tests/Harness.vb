@@ -18,6 +18,7 @@ Friend Class Session
     Implements IDisposable
 
     Private Shared ReadOnly _work As New BlockingCollection(Of Action)
+    Private Shared ReadOnly _swallowed As New List(Of Exception)
     Private Shared ReadOnly _uiThread As Thread = StartUiThread()
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
@@ -25,7 +26,8 @@ Friend Class Session
     Public ReadOnly Statuses As New List(Of String)
 
     ''' <summary>
-    ''' Runs a test's steps on the UI thread, where every session lives, and rethrows their failure.
+    ''' Runs a test's steps on the UI thread, where every session lives, and rethrows their failure,
+    ''' or the first exception the message loop caught meanwhile.
     ''' </summary>
     Public Shared Sub Run(ByVal steps As Action)
         Dim failure As Exception = Nothing
@@ -36,6 +38,8 @@ Friend Class Session
                           Catch ex As Exception
                               failure = ex
                           End Try
+                          If failure Is Nothing Then failure = _swallowed.FirstOrDefault()
+                          _swallowed.Clear()
                           done.Set()
                       End Sub)
             done.Wait()
@@ -45,6 +49,7 @@ Friend Class Session
 
     Private Shared Function StartUiThread() As Thread
         Dim thread As New Thread(Sub()
+                                     AddHandler Application.ThreadException, Sub(sender, e) _swallowed.Add(e.Exception)
                                      For Each work As Action In _work.GetConsumingEnumerable()
                                          work()
                                      Next

@@ -80,13 +80,13 @@ Public Class JobTests
     Public Sub J05_CopyAddsTheCurrentRowAsANewItem()
         Session.Run(Sub()
                         Using s As New Session()
-                            s.Choose("cboClinics", "0101")
+                            s.Choose("cboClinics", "0103")
                             Dim grid As DataGridView = s.Grid()
                             grid.CurrentCell = grid.Rows(0).Cells("colInv")
                             s.Click("btnCopy")
-                            Assert.Equal(New String() {"SN-1001", "SN-1002", "SN-1001"}, s.Serials())
-                            Assert.Equal(New Object() {"1001", "", "Breast Pumps", "Hospital Grade", "01", "0101", "Purchased"},
-                                         {"colInv", "colStatus", "colCategory", "colType", "colLAID", "colClinicID", "colOriginCd"}.Select(Function(c) grid.Rows(2).Cells(c).FormattedValue).ToArray())
+                            Assert.Equal(New String() {"SN-1005", "SN-1005"}, s.Serials())
+                            Assert.Equal(New Object() {"1005", "", "Scales", "Adult Scale", "01", "0103", "Rented", "MedRent Inc."},
+                                         {"colInv", "colStatus", "colCategory", "colType", "colLAID", "colClinicID", "colOriginCd", "colRentalCompany"}.Select(Function(c) grid.Rows(1).Cells(c).FormattedValue).ToArray())
                         End Using
                     End Sub)
     End Sub
@@ -115,6 +115,8 @@ Public Class JobTests
                             Assert.Equal(New String() {"Serial Number already exists. Duplicate records are not allowed."}, s.Messages())
                             Assert.True(s.Find(Of TextBox)("txtSerialNo").ReadOnly)
                             Assert.False(s.Find(Of Button)("btnSearch").Enabled)
+                            s.Click("btnAddRow")
+                            Assert.Equal(2, s.Grid().RowCount)
                             Session.Type(s.Grid(), 0, "colProductSerialNr", "SN-1001")
                             Assert.Empty(s.Messages())
                             Assert.True(s.Find(Of Button)("btnSearch").Enabled)
@@ -129,12 +131,12 @@ Public Class JobTests
                             s.Choose("cboClinics", "0102")
                             Dim shown As New List(Of Object)
                             s.OpenHistory(0, Sub(window)
-                                                 shown.AddRange({"Label1", "Label2", "Label3", "lblModifiedUser"}.Select(Function(n) Session.Part(Of Label)(window, n).Text))
+                                                 shown.AddRange({"Label1", "Label2", "Label3", "lblModifiedUser", "lblModifiedDate"}.Select(Function(n) Session.Part(Of Label)(window, n).Text))
                                                  Dim history As DataGridView = Session.Part(Of DataGridView)(window, "grdItemHistory")
                                                  shown.AddRange(history.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("colTransactionType").FormattedValue))
                                                  Session.Part(Of Button)(window, "btnClose").PerformClick()
                                              End Sub)
-                            Assert.Equal(New Object() {"SN-1003", "Breast Pumps", "Single User", "jsmith", "Returned", "Issued", "New"}, shown.ToArray())
+                            Assert.Equal(New Object() {"SN-1003", "Breast Pumps", "Single User", "jsmith", New Date(2024, 1, 15).ToShortDateString(), "Returned", "Issued", "New"}, shown.ToArray())
                         End Using
                     End Sub)
     End Sub
@@ -207,8 +209,10 @@ Public Class JobTests
                             Dim captions As New List(Of String)
                             Session.Answering(Sub() s.Click("btnClose"), Session.Press("Cancel", captions))
                             Assert.True(s.Shell.Visible)
+                            Dim save As Button = s.Find(Of Button)("btnSave")
                             Session.Answering(Sub() s.Click("btnClose"), Session.Press("No", captions))
                             Assert.False(s.Shell.Visible)
+                            Assert.False(save.Enabled)
                             Assert.Equal(New String() {"Save Confirmation", "Save Confirmation"}, captions.ToArray())
                             Assert.Equal("1001", s.Stored().cSerializedInventoryItemList.First(Function(i) i.ID = SN1001).InventoryNr)
                         End Using

@@ -46,8 +46,11 @@ Public Class RuleTests
     Public Sub TheDuplicateKeyHoldsAgencyAndClinicAndARowNeedsASerialNumber()
         Session.Run(Sub()
                         Using s As New Session()
-                            s.Choose("cboClinics", "0101")
-                            Session.Type(s.Grid(), 0, "colProductSerialNr", "SN-2003")
+                            s.Choose("cboClinics", "0102")
+                            s.Choose("cboTimeStudyPeriod", "Breast")
+                            s.Choose("cboFilterByType", "Hospital")
+                            s.Click("btnAddRow")
+                            Session.Type(s.Grid(), 0, "colProductSerialNr", "SN-1001")
                             Assert.Empty(s.Messages())
                             Session.Type(s.Grid(), 0, "colProductSerialNr", " ")
                             Assert.Equal(New String() {"Serial Number is required."}, s.Messages())
@@ -185,14 +188,22 @@ Public Class RuleTests
     End Sub
 
     ''' <summary>
-    ''' Another module's tree, which publishes "LA/Clinic FI" when the user selects a node.
+    ''' Another module's tree, which publishes "LA/Clinic FI" when the user selects a node and asks the
+    ''' open views to close through "CloseYourView".
     ''' </summary>
     Public Class Tree
         <EventPublication("LA/Clinic FI")> _
         Public Event NodeSelected As EventHandler
 
+        <EventPublication("CloseYourView")> _
+        Public Event CloseViews As EventHandler(Of TALMEBEX.Infrastructure.Interface.EventArgs(Of Boolean))
+
         Public Sub SelectNode()
             RaiseEvent NodeSelected(Me, System.EventArgs.Empty)
+        End Sub
+
+        Public Sub CloseTheViews()
+            RaiseEvent CloseViews(Me, New TALMEBEX.Infrastructure.Interface.EventArgs(Of Boolean))
         End Sub
     End Class
 
@@ -213,9 +224,13 @@ Public Class RuleTests
                                 Dim tree As New Tree
                                 s.Shell.RootWorkItem.Items.Add(tree)
                                 If nodeSelected Then tree.SelectNode()
-                                s.Click("btnClose")
-                                Assert.False(s.Shell.Visible)
+                                tree.CloseTheViews()
+                                Assert.Empty(s.Shell.Controls.Find("grdSerializedInventoryItems", True))
                                 Assert.Equal(nodeSelected, s.Shell.RootWorkItem.State("SerializedInventory") IsNot Nothing)
+                                Session.Edit(s.Folder, "SerializedInventory.xml", Sub(inventory) inventory.Descendants("ProductSerialNr").First().Value = "SN-X")
+                                s.Shell.RootWorkItem.Items.AddNew(Of SerializedInvModule)().Load()
+                                s.Choose("cboClinics", "0101")
+                                Assert.Equal(If(nodeSelected, "SN-1001", "SN-X"), s.Serials()(0))
                             End Using
                         Next
                     End Sub)
