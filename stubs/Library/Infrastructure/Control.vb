@@ -28,12 +28,14 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RowValid As Boolean
 
         ''' <summary>
-        ''' Applies the WIC look: shaded alternate rows, fixed row heights.
+        ''' Applies the WIC look: shaded alternate rows, fixed row heights; then lays the grid out, so a
+        ''' column that fills takes the room left.
         ''' </summary>
         Public Sub SetGridStyle()
             Me.AlternatingRowsDefaultCellStyle.BackColor = SystemColors.ControlLight
             Me.AllowUserToResizeRows = False
             Me.RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing
+            Me.PerformLayout()
         End Sub
 
         Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
