@@ -20,7 +20,6 @@ Namespace TALMEBEX.CacheConfigController.Services
 
         Public Sub New(proxy As OperationProxyService.Services.IOperationProxyService)
             Me._proxy = proxy
-            Me.UpdateSerializedInventoryItem()
         End Sub
 
         ''' <summary>The cached items, as the server had them at the last reload.</summary>

@@ -36,10 +36,10 @@ Namespace TALMEBEX.CodeController.Services
     Public Class CodeService
         Implements ICodeService
 
-        Private ReadOnly _file As String
+        Private ReadOnly _root As XElement
 
         Public Sub New(dataFolder As String)
-            Me._file = Path.Combine(dataFolder, "Codes.xml")
+            Me._root = XDocument.Load(Path.Combine(dataFolder, "Codes.xml")).Root
         End Sub
 
         Public Function GetCodeList(codeType As Integer, addBlank As Boolean) As cCodeType Implements ICodeService.GetCodeList
@@ -50,7 +50,7 @@ Namespace TALMEBEX.CodeController.Services
         Public Function GetCodeList(codeType As Integer, addBlank As Boolean, activeOnly As Boolean) As cCodeType Implements ICodeService.GetCodeList
             Dim result As New cCodeType
             If addBlank Then result.cCodeList.Add(New cCode)
-            For Each code In XDocument.Load(Me._file).Root.Elements("CodeList").Where(Function(l) l.@Type = codeType.ToString).Elements("Code")
+            For Each code In Me._root.Elements("CodeList").Where(Function(l) l.@Type = codeType.ToString).Elements("Code")
                 If activeOnly AndAlso code.@Status = "D" Then Continue For
                 result.cCodeList.Add(New cCode With {.AssignedCd = code.@Cd, .LongDc = code.@Dc, .Status = code.@Status})
             Next

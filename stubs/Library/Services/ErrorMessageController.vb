@@ -27,15 +27,15 @@ Namespace TALMEBEX.ErrorMessageController.Services
     Public Class ErrorMessageService
         Implements IErrorMessageService
 
-        Private ReadOnly _file As String
+        Private ReadOnly _root As XElement
 
         Public Sub New(dataFolder As String)
-            Me._file = Path.Combine(dataFolder, "ErrorMessages.xml")
+            Me._root = XDocument.Load(Path.Combine(dataFolder, "ErrorMessages.xml")).Root
         End Sub
 
         ''' <summary>A new copy of the message with that number (callers format it in place), or Nothing.</summary>
         Public Function GetErrorMessage(number As Integer) As cErrorMessage Implements IErrorMessageService.GetErrorMessage
-            Dim message = XDocument.Load(Me._file).Root.Elements("Message").FirstOrDefault(Function(m) m.@Cd = number.ToString)
+            Dim message = Me._root.Elements("Message").FirstOrDefault(Function(m) m.@Cd = number.ToString)
             If message Is Nothing Then Return Nothing
             Return New cErrorMessage With {.PublicErrorCd = message.@Cd, .PublicErrorDc = message.Value}
         End Function

@@ -17,16 +17,15 @@ Namespace TALMEBEX.LoginController.Services
     Public Class LoginService
         Implements ILoginService
 
-        Private ReadOnly _file As String
+        Private ReadOnly _root As XElement
 
         Public Sub New(dataFolder As String)
-            Me._file = Path.Combine(dataFolder, "User.xml")
+            Me._root = XDocument.Load(Path.Combine(dataFolder, "User.xml")).Root
         End Sub
 
         ''' <summary>The signed-in user's LAID and ClinicID.</summary>
         Public Function GetUserApplicationSetting() As cUserApplicationSettings Implements ILoginService.GetUserApplicationSetting
-            Dim user = XDocument.Load(Me._file).Root
-            Return New cUserApplicationSettings With {.LAID = New Guid(user.@LAID), .ClinicID = New Guid(user.@ClinicID)}
+            Return New cUserApplicationSettings With {.LAID = New Guid(Me._root.@LAID), .ClinicID = New Guid(Me._root.@ClinicID)}
         End Function
 
     End Class

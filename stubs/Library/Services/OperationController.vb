@@ -56,10 +56,10 @@ Namespace TALMEBEX.OperationController.Services
     Public Class OperationService
         Implements IOperationService
 
-        Private ReadOnly _file As String
+        Private ReadOnly _root As XElement
 
         Public Sub New(dataFolder As String)
-            Me._file = Path.Combine(dataFolder, "Categories.xml")
+            Me._root = XDocument.Load(Path.Combine(dataFolder, "Categories.xml")).Root
         End Sub
 
         ''' <summary>
@@ -69,7 +69,7 @@ Namespace TALMEBEX.OperationController.Services
         Public Function GetSerializedInventoryCategory(activeOnly As Boolean, addBlank As Boolean) As ClientList(Of cSerializedInventoryCategoryReadOnly) Implements IOperationService.GetSerializedInventoryCategory
             Dim result As New ClientList(Of cSerializedInventoryCategoryReadOnly)
             If addBlank Then result.Add(New cSerializedInventoryCategoryReadOnly)
-            For Each element In XDocument.Load(Me._file).Root.Elements("Category")
+            For Each element In Me._root.Elements("Category")
                 If activeOnly AndAlso element.@Status = "D" Then Continue For
                 Dim category As New cSerializedInventoryCategoryReadOnly With {.ID = New Guid(element.@ID), .Name = element.@Name}
                 For Each type In element.Elements("Type")

@@ -24,10 +24,10 @@ Namespace TALMEBEX.SecurityController.Services
     Public Class SecurityService
         Implements ISecurityService
 
-        Private ReadOnly _file As String
+        Private ReadOnly _root As XElement
 
         Public Sub New(dataFolder As String)
-            Me._file = Path.Combine(dataFolder, "User.xml")
+            Me._root = XDocument.Load(Path.Combine(dataFolder, "User.xml")).Root
         End Sub
 
         Public Function GetViewPermissionLevel(viewName As String) As Level Implements ISecurityService.GetViewPermissionLevel
@@ -48,8 +48,7 @@ Namespace TALMEBEX.SecurityController.Services
         ''' reaches it and the screen grants the right.
         ''' </summary>
         Public Function GetUnitPermission(moduleName As String, viewName As String, LAID As Guid?, clinicID As Guid?) As IUnitAccess Implements ISecurityService.GetUnitPermission
-            Dim user = XDocument.Load(Me._file).Root
-            Dim reaches = Function(level As Level) level = Level.AllLevel OrElse (level <> Level.None AndAlso LAID.HasValue AndAlso LAID.Value = New Guid(user.@LAID))
+            Dim reaches = Function(level As Level) level = Level.AllLevel OrElse (level <> Level.None AndAlso LAID.HasValue AndAlso LAID.Value = New Guid(Me._root.@LAID))
             Dim screen = Me.GetScreen(viewName)
             Dim canUpdate As Boolean = reaches(Me.GetUpdatePermissionLevel(viewName))
             Dim granted = Function(right As String) canUpdate AndAlso CBool(screen.Attribute(right).Value)
@@ -57,7 +56,7 @@ Namespace TALMEBEX.SecurityController.Services
         End Function
 
         Private Function GetScreen(viewName As String) As XElement
-            Return XDocument.Load(Me._file).Root.Elements("Screen").FirstOrDefault(Function(s) s.@Name = viewName)
+            Return Me._root.Elements("Screen").FirstOrDefault(Function(s) s.@Name = viewName)
         End Function
 
         Private Function GetLevel(viewName As String, attribute As String) As Level
