@@ -147,12 +147,12 @@ Friend Class Session
     End Sub
 
     ''' <summary>
-    ''' Clicks the History link of a grid row; inPopup works in the pop-up window, more answers what it opens.
+    ''' Clicks the History link of a grid row; inPopup works in the window that opens.
     ''' </summary>
-    Public Sub OpenHistory(ByVal row As Integer, ByVal inPopup As Action(Of Form), ParamArray more As Action(Of Form)())
+    Public Sub OpenHistory(ByVal row As Integer, ByVal inPopup As Action(Of Form))
         Dim grid As DataGridView = Me.Grid()
         grid.CurrentCell = grid.Rows(row).Cells("colHistory")
-        Answering(Sub() Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(grid.Columns("colHistory").Index, row)), {inPopup}.Concat(more).ToArray())
+        Answering(Sub() Raise(grid, "OnCellClick", New DataGridViewCellEventArgs(grid.Columns("colHistory").Index, row)), inPopup)
     End Sub
 
     ''' <summary>
