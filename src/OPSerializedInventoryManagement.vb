@@ -693,7 +693,7 @@ Public Class OPSerializedInventoryManagement
             For Each a_cinventoryItemList As cSerializedInventoryItem In _presenter.Data.cSerializedInventoryItemList
                 If Len(RTrim(a_cinventoryItemList.ProductSerialNr)) >= theLength Then
                     If Strings.Left(RTrim(a_cinventoryItemList.ProductSerialNr), theLength) = thePrefix Then
-                        _presenter.Data.cFilteredInventoryItemList.Add(a_cinventoryItemList)
+                        flist.Add(a_cinventoryItemList)
                     End If
                 End If
             Next
@@ -706,8 +706,8 @@ Public Class OPSerializedInventoryManagement
 
         Dim Lastid As Guid? = Nothing
 
-        ' An exact match is kept only if the user can access this screen for the item's agency and
-        ' clinic. setAccess then tracks the last kept item.
+        ' A match, by prefix or exact, is kept only if the user can access this screen for the item's
+        ' agency and clinic. setAccess then tracks the last kept item.
         For Each aitem In flist
             '20080920
             Dim aunitAccess As IUnitAccess = Nothing

@@ -30,7 +30,7 @@ Public Class RuleTests
                             search.Text = ""
                             s.Click("btnSearch")
                             Assert.Equal(New String() {"Please enter a serial number to search for."}, s.Messages())
-                            search.Text = "SN-1%"
+                            search.Text = "SN-%"
                             s.Click("btnSearch")
                             Assert.Equal(6, s.Serials().Length)
                             Assert.Empty(s.Messages())
