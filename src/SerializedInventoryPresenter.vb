@@ -354,17 +354,20 @@ Public Class SerializedInventoryPresenter
     ''' <summary>
     ''' Reads _clinicList, which OnViewReady fills, so this must not run before the view is
     ''' ready. With a clinic, both FF IDs come from that clinic. With none, the agency FF ID
-    ''' comes from the first clinic listed for the agency.
+    ''' comes from the first clinic listed for the agency. A clinic or agency missing from the
+    ''' list leaves the FF IDs as they were.
     ''' </summary>
     Public Sub GetFFID(serializedInvItem As cSerializedInventoryItem)
         If serializedInvItem.Cln_ID.HasValue Then
             Dim clinic As cClinicList = _clinicList.Where(Function(thisClinic) thisClinic.ID = serializedInvItem.Cln_ID).FirstOrDefault
-            serializedInvItem.ClinicFFID = clinic.FFClinicID
-            serializedInvItem.LocalAgencyFFID = clinic.FFLocalAgencyID
+            If clinic IsNot Nothing Then
+                serializedInvItem.ClinicFFID = clinic.FFClinicID
+                serializedInvItem.LocalAgencyFFID = clinic.FFLocalAgencyID
+            End If
         Else
 
             Dim clinic As cClinicList = _clinicList.Where(Function(thisClinic) thisClinic.LA_ID = serializedInvItem.LA_ID).FirstOrDefault
-            serializedInvItem.LocalAgencyFFID = clinic.FFLocalAgencyID
+            If clinic IsNot Nothing Then serializedInvItem.LocalAgencyFFID = clinic.FFLocalAgencyID
         End If
         ' Status and category are filled here too, so every caller of GetFFID gets a fully
         ' prepared item.

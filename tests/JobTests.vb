@@ -24,6 +24,10 @@ Public Class JobTests
                             Assert.Equal("01 - County Health", s.Find(Of ComboBox)("cboLocalAgency").Text)
                             Assert.True(s.Find(Of Button)("btnSave").Enabled)
                         End Using
+                        Using s As New Session(Sub(folder) Session.Edit(folder, "LocalAgencies.xml", Sub(agencies) agencies.Descendants("Clinic").Last().Remove()))
+                            s.Choose("cboClinics", "0101")
+                            Assert.Equal(New String() {"SN-1001", "SN-1002"}, s.Serials())
+                        End Using
                     End Sub)
     End Sub
 
