@@ -90,7 +90,7 @@ Public Class OPSerializedInventoryHistoryPopup
 
             ' A row can be removed only if it has no PersonID, its transaction is not "new", and
             ' the user may delete.
-            btnRemoveRow.Enabled = (Not selectedItemHistory Is Nothing AndAlso String.IsNullOrEmpty(selectedItemHistory.PersonID) AndAlso Not selectedItemHistory.TransactionTypeCd.Trim.ToLower = "new" AndAlso _unitAccess.CanDelete)
+            btnRemoveRow.Enabled = (Not selectedItemHistory Is Nothing AndAlso String.IsNullOrEmpty(selectedItemHistory.PersonID) AndAlso (String.IsNullOrEmpty(selectedItemHistory.TransactionTypeCd) OrElse selectedItemHistory.TransactionTypeCd.Trim.ToLower <> "new") AndAlso _unitAccess.CanDelete)
         Else
 
             btnAddRow.Enabled = False
@@ -233,7 +233,7 @@ Public Class OPSerializedInventoryHistoryPopup
 
                     btnRemoveRow.Enabled = (_unitAccess.CanDelete AndAlso _
                                        Not ((selectedItemHistory.Part_ID.HasValue AndAlso selectedItemHistory.Part_ID.Value <> Guid.Empty) OrElse _
-                                            selectedItemHistory.TransactionTypeCd.Trim.ToLower = "new"))
+                                            (Not String.IsNullOrEmpty(selectedItemHistory.TransactionTypeCd) AndAlso selectedItemHistory.TransactionTypeCd.Trim.ToLower = "new")))
 
                 End If
             End If

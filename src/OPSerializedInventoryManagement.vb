@@ -660,7 +660,7 @@ Public Class OPSerializedInventoryManagement
             ' current row. Items already issued or retired are skipped.
             For Each acurrItem In _presenter.Data.cFilteredInventoryItemList
                 'If the status of the item is issued or retired, don't retire again the item
-                If acurrItem.Status.Trim().ToLowerInvariant() <> "issued" And acurrItem.Status.Trim().ToLowerInvariant() <> "retired" Then
+                If Trim(acurrItem.Status).ToLowerInvariant() <> "issued" And Trim(acurrItem.Status).ToLowerInvariant() <> "retired" Then
 
                     'Create a new item history 
                     aitemhist = New cSerializedInventoryItemHistory(acurrItem.ID, "RETR")
