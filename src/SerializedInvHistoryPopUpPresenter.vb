@@ -36,7 +36,7 @@ Public Class SerializedInvHistoryPopUpPresenter
 
     ReadOnly Property ItemList() As [Interface].BusinessEntities.cSerializedInventoryItem
         Get
-            Dim myItem As [Interface].BusinessEntities.cSerializedInventoryItem = CType(WorkItem.State("SerializedInventory"), [Interface].BusinessEntities.cSerializedInventoryItem)
+            Dim myItem As [Interface].BusinessEntities.cSerializedInventoryItem = CType(WorkItem.State("SerializedInventory"), [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)?.cSelectedInventoryItemList.FirstOrDefault()
             _serInvID = CType(WorkItem.State("serializedInventoryId"), Guid)
 
             Dim myEntity As [Interface].BusinessEntities.cSerializedInventoryItem
@@ -226,16 +226,14 @@ Public Class SerializedInvHistoryPopUpPresenter
 
         field = String.Empty
 
-        For Each serInvH As TALMEBEX.SerializedInv.Interface.BusinessEntities.cSerializedInventoryItemHistory In _SerInvDatasetEntity.cSelectedInventoryItemList(0).cSerializedInventoryItemHistoryList
-            For Each wicValResult As Infrastructure.Interface.BusinessEntities.WICValidationResult In myResult
-                ' Each validation message must be a numeric error code. Convert.ToInt32 throws
-                ' on other text.
-                myMessage = Errservice.GetErrorMessage(Convert.ToInt32(wicValResult.Message))
-                myMessage.PublicErrorDc = String.Format(myMessage.PublicErrorDc, wicValResult.Parameters)
-                _strErrorMsg.AppendLine(myMessage.PublicErrorDc)
-                errorMessageList.Add(myMessage)
-                field = myMessage.PublicErrorCd & myMessage.PublicErrorDc
-            Next
+        For Each wicValResult As Infrastructure.Interface.BusinessEntities.WICValidationResult In myResult
+            ' Each validation message must be a numeric error code. Convert.ToInt32 throws
+            ' on other text.
+            myMessage = Errservice.GetErrorMessage(Convert.ToInt32(wicValResult.Message))
+            myMessage.PublicErrorDc = String.Format(myMessage.PublicErrorDc, wicValResult.Parameters)
+            _strErrorMsg.AppendLine(myMessage.PublicErrorDc)
+            errorMessageList.Add(myMessage)
+            field = myMessage.PublicErrorCd & myMessage.PublicErrorDc
         Next
 
         ' Only one "new" transaction without an FFMemberID is allowed. For example, with three
