@@ -67,6 +67,7 @@ Public Class SerializedInventoryPresenter
             For Each category In AllCategories
                 For Each type In category.cSerializedInventoryTypeReadOnlyList
                     If type.Description.Trim.Equals(String.Empty) AndAlso Not other Then
+                        other = True
                     ElseIf type.Description.Trim.Equals(String.Empty) Then
                         Continue For
                     End If
@@ -211,6 +212,7 @@ Public Class SerializedInventoryPresenter
             Return _serInvID
         End Get
         Set(value As Guid)
+            _serInvID = value
             Me.WorkItem.State("serializedInventoryId") = value
         End Set
     End Property
@@ -301,6 +303,7 @@ Public Class SerializedInventoryPresenter
             ' Clinics must load before the loop, since GetFFID looks each item up in this
             ' list.
             _clinicList = _laService.GetClinics
+            _SerInvDatasetEntity.cFilteredInventoryItemList.Clear()
             _SerInvDatasetEntity.cSerializedInventoryItemList.ForEach(
               Sub(inventoryItem As cSerializedInventoryItem)
                   GetFFID(inventoryItem)
