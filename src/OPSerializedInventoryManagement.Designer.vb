@@ -30,7 +30,7 @@ Partial Class OPSerializedInventoryManagement
         Dim DataGridViewCellStyle9 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.lblDeadlineForSubmissionValue = New System.Windows.Forms.Label()
         Me.lblFilterByType = New System.Windows.Forms.Label()
-        Me.cboTimeStudyPeriod = New TALMEBEX.Infrastructure.Control.WICComboBox()
+        Me.cboFilterByCategory = New TALMEBEX.Infrastructure.Control.WICComboBox()
         Me.lblFilterByCategory = New System.Windows.Forms.Label()
         Me.cboLocalAgency = New TALMEBEX.Infrastructure.Control.WICComboBox()
         Me.lblLocalAgency = New System.Windows.Forms.Label()
@@ -129,19 +129,19 @@ Partial Class OPSerializedInventoryManagement
         Me.lblFilterByType.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.lblFilterByType.UseMnemonic = False
         '
-        'cboTimeStudyPeriod
+        'cboFilterByCategory
         '
-        Me.cboTimeStudyPeriod.AllowNull = False
-        Me.cboTimeStudyPeriod.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboTimeStudyPeriod.FormattingEnabled = True
-        Me.cboTimeStudyPeriod.Location = New System.Drawing.Point(273, 134)
-        Me.cboTimeStudyPeriod.MyActiveList = Nothing
-        Me.cboTimeStudyPeriod.MyList = Nothing
-        Me.cboTimeStudyPeriod.Name = "cboTimeStudyPeriod"
-        Me.cboTimeStudyPeriod.ReadOnly = False
-        Me.cboTimeStudyPeriod.Size = New System.Drawing.Size(249, 21)
-        Me.cboTimeStudyPeriod.TabIndex = 4
-        Me.cboTimeStudyPeriod.Type = TALMEBEX.Infrastructure.Control.AcceptedType.None
+        Me.cboFilterByCategory.AllowNull = False
+        Me.cboFilterByCategory.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFilterByCategory.FormattingEnabled = True
+        Me.cboFilterByCategory.Location = New System.Drawing.Point(273, 134)
+        Me.cboFilterByCategory.MyActiveList = Nothing
+        Me.cboFilterByCategory.MyList = Nothing
+        Me.cboFilterByCategory.Name = "cboFilterByCategory"
+        Me.cboFilterByCategory.ReadOnly = False
+        Me.cboFilterByCategory.Size = New System.Drawing.Size(249, 21)
+        Me.cboFilterByCategory.TabIndex = 4
+        Me.cboFilterByCategory.Type = TALMEBEX.Infrastructure.Control.AcceptedType.None
         '
         'lblFilterByCategory
         '
@@ -662,7 +662,7 @@ Partial Class OPSerializedInventoryManagement
         Me.Controls.Add(Me.lblClinic)
         Me.Controls.Add(Me.lblDeadlineForSubmissionValue)
         Me.Controls.Add(Me.lblFilterByType)
-        Me.Controls.Add(Me.cboTimeStudyPeriod)
+        Me.Controls.Add(Me.cboFilterByCategory)
         Me.Controls.Add(Me.lblFilterByCategory)
         Me.Controls.Add(Me.cboLocalAgency)
         Me.Controls.Add(Me.lblLocalAgency)
@@ -683,7 +683,7 @@ Partial Class OPSerializedInventoryManagement
         Me.Controls.SetChildIndex(Me.lblLocalAgency, 0)
         Me.Controls.SetChildIndex(Me.cboLocalAgency, 0)
         Me.Controls.SetChildIndex(Me.lblFilterByCategory, 0)
-        Me.Controls.SetChildIndex(Me.cboTimeStudyPeriod, 0)
+        Me.Controls.SetChildIndex(Me.cboFilterByCategory, 0)
         Me.Controls.SetChildIndex(Me.lblFilterByType, 0)
         Me.Controls.SetChildIndex(Me.lblDeadlineForSubmissionValue, 0)
         Me.Controls.SetChildIndex(Me.lblClinic, 0)
@@ -709,7 +709,7 @@ Partial Class OPSerializedInventoryManagement
     End Sub
     Friend WithEvents lblDeadlineForSubmissionValue As System.Windows.Forms.Label
     Friend WithEvents lblFilterByType As System.Windows.Forms.Label
-    Friend WithEvents cboTimeStudyPeriod As TALMEBEX.Infrastructure.Control.WICComboBox
+    Friend WithEvents cboFilterByCategory As TALMEBEX.Infrastructure.Control.WICComboBox
     Friend WithEvents lblFilterByCategory As System.Windows.Forms.Label
     Friend WithEvents cboLocalAgency As TALMEBEX.Infrastructure.Control.WICComboBox
     Friend WithEvents lblLocalAgency As System.Windows.Forms.Label

@@ -242,7 +242,7 @@ Public Class OPSerializedInventoryManagement
         bsCategory.DataSource = _presenter.ActiveCategories
         bsSerializedInv.RaiseListChangedEvents = True
 
-        With cboTimeStudyPeriod
+        With cboFilterByCategory
             .DisplayMember = "Name"
             .ValueMember = "ID"
             .DataSource = bsCategory
@@ -261,7 +261,7 @@ Public Class OPSerializedInventoryManagement
     End Sub
 
     Private Sub bindTypeList()
-        If cboTimeStudyPeriod.SelectedIndex >= 0 Then
+        If cboFilterByCategory.SelectedIndex >= 0 Then
             Me.bsSerializedInv.RaiseListChangedEvents = False
             ' The type filter is chained to bsCategory, so it follows the currently selected
             ' category.
@@ -334,22 +334,22 @@ Public Class OPSerializedInventoryManagement
                         ' Only these five combinations of agency, clinic, category and type add
                         ' criteria. With any other combination alst stays empty, nothing is copied
                         ' from flist, and the filtered list stays as cleared above.
-                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboTimeStudyPeriod.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
+                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByCategory.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
                             alst.Add("LA_ID", Me.cboLocalAgency.SelectedValue)
                             alst.Add("Cln_ID", Me.cboClinics.SelectedValue)
-                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboTimeStudyPeriod.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
+                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByCategory.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
                             alst.Add("LA_ID", Me.cboLocalAgency.SelectedValue)
                             alst.Add("Cln_ID", Me.cboClinics.SelectedValue)
-                            alst.Add("categoryID", Me.cboTimeStudyPeriod.SelectedValue)
-                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboTimeStudyPeriod.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) <> System.Guid.Empty
+                            alst.Add("categoryID", Me.cboFilterByCategory.SelectedValue)
+                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByCategory.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) <> System.Guid.Empty
                             alst.Add("LA_ID", Me.cboLocalAgency.SelectedValue)
                             alst.Add("Cln_ID", Me.cboClinics.SelectedValue)
-                            alst.Add("categoryID", Me.cboTimeStudyPeriod.SelectedValue)
+                            alst.Add("categoryID", Me.cboFilterByCategory.SelectedValue)
                             alst.Add("SIT_ID", Me.cboFilterByType.SelectedValue)
-                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboTimeStudyPeriod.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
-                            alst.Add("categoryID", Me.cboTimeStudyPeriod.SelectedValue)
-                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboTimeStudyPeriod.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) <> System.Guid.Empty
-                            alst.Add("categoryID", Me.cboTimeStudyPeriod.SelectedValue)
+                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboFilterByCategory.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) = System.Guid.Empty
+                            alst.Add("categoryID", Me.cboFilterByCategory.SelectedValue)
+                        Case CType(Me.cboLocalAgency.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) = System.Guid.Empty AndAlso CType(Me.cboFilterByCategory.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboFilterByType.SelectedValue, Guid) <> System.Guid.Empty
+                            alst.Add("categoryID", Me.cboFilterByCategory.SelectedValue)
                             alst.Add("SIT_ID", Me.cboFilterByType.SelectedValue)
                     End Select
             End Select
@@ -476,7 +476,7 @@ Public Class OPSerializedInventoryManagement
         cboLocalAgency.ReadOnly = value
         cboClinics.ReadOnly = value
         cboFilterByType.ReadOnly = value
-        cboTimeStudyPeriod.ReadOnly = value
+        cboFilterByCategory.ReadOnly = value
         rdoAll.Enabled = Not value
         rdoInCirculation.Enabled = Not value
         btnSearch.Enabled = Not value
@@ -494,7 +494,7 @@ Public Class OPSerializedInventoryManagement
 
 #Region "Control Events"
 
-    Private Sub cboLocalAgency_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLocalAgency.SelectionChangeCommitted
+    Private Sub cboLocalAgency_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboLocalAgency.SelectionChangeCommitted
         SetUpClinicList()
     End Sub
 
@@ -514,10 +514,7 @@ Public Class OPSerializedInventoryManagement
 
     End Sub
 
-    ''' <summary>
-    ''' cboTimeStudyPeriod holds the categories, shown under the Filter By Category label.
-    ''' </summary>
-    Private Sub cboTimeStudyPeriod_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTimeStudyPeriod.SelectionChangeCommitted
+    Private Sub cboFilterByCategory_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFilterByCategory.SelectionChangeCommitted
         GetFilteredData()
 
         Me.setAccess(Me.cboLocalAgency.SelectedValue, Me.cboClinics.SelectedValue)
@@ -526,8 +523,8 @@ Public Class OPSerializedInventoryManagement
         '20090120
         Dim value As Guid = System.Guid.Empty
 
-        If Not Me.cboTimeStudyPeriod.SelectedValue Is Nothing Then
-            value = CType(Me.cboTimeStudyPeriod.SelectedValue, Guid)
+        If Not Me.cboFilterByCategory.SelectedValue Is Nothing Then
+            value = CType(Me.cboFilterByCategory.SelectedValue, Guid)
         End If
 
         ' When a category filter is chosen the row category cannot be edited, so rows keep the
@@ -906,8 +903,8 @@ Public Class OPSerializedInventoryManagement
         Dim value As Guid = System.Guid.Empty ''20080911
         Dim acatvalue As Guid = System.Guid.Empty ''20080911
 
-        If Not Me.cboTimeStudyPeriod.SelectedValue Is Nothing Then
-            value = CType(Me.cboTimeStudyPeriod.SelectedValue, Guid)
+        If Not Me.cboFilterByCategory.SelectedValue Is Nothing Then
+            value = CType(Me.cboFilterByCategory.SelectedValue, Guid)
         End If
 
         If Not Me.cboFilterByType.SelectedValue Is Nothing Then

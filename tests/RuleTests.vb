@@ -47,7 +47,7 @@ Public Class RuleTests
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0102")
-                            s.Choose("cboTimeStudyPeriod", "Breast")
+                            s.Choose("cboFilterByCategory", "Breast")
                             s.Choose("cboFilterByType", "Hospital")
                             s.Click("btnAddRow")
                             Session.Type(s.Grid(), 0, "colProductSerialNr", "SN-1001")
