@@ -162,7 +162,7 @@ Public Class OPSerializedInventoryHistoryPopup
             bsSerItemHistory.AddNew()
 
             'Enable editing on added row, set focus there
-            grdItemHistory.CurrentCell = grdItemHistory(0, grdItemHistory.CurrentCell.RowIndex)
+            grdItemHistory.CurrentCell = grdItemHistory(colRecordedDt.Index, grdItemHistory.CurrentCell.RowIndex)
             grdItemHistory.BeginEdit(True)
 
         End If
@@ -193,9 +193,9 @@ Public Class OPSerializedInventoryHistoryPopup
         End If
 
         If TypeOf grdItemHistory.EditingControl Is System.Windows.Forms.ComboBox Then
-            ' Index 1 is colTransactionType. Its editing combo lists TransactionList, while the
-            ' column itself displays through bsTransaction.
-            If grdItemHistory.CurrentCell.ColumnIndex = 1 Then
+            ' The transaction editor lists TransactionList, while the column itself displays
+            ' through bsTransaction.
+            If grdItemHistory.CurrentCell.ColumnIndex = colTransactionType.Index Then
                 Dim cb As ComboBox = CType(grdItemHistory.EditingControl, ComboBox)
                 cb.DataSource = _presenter.TransactionList
             End If

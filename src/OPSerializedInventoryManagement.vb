@@ -583,8 +583,8 @@ Public Class OPSerializedInventoryManagement
         If CType(Me.cboLocalAgency.SelectedValue, Guid) <> System.Guid.Empty AndAlso CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty Then
             If grdSerializedInventoryItems.RowValid Then
                 bsSerializedInv.AddNew()
-                ' Moves to column 1, the serial number, of the new row.
-                Me.grdSerializedInventoryItems.CurrentCell = Me.grdSerializedInventoryItems(1, grdSerializedInventoryItems.CurrentCell.RowIndex)
+                ' Moves to the serial number of the new row.
+                Me.grdSerializedInventoryItems.CurrentCell = Me.grdSerializedInventoryItems(colProductSerialNr.Index, grdSerializedInventoryItems.CurrentCell.RowIndex)
                 Me.grdSerializedInventoryItems.BeginEdit(True)
                 txtSerialNo.Text = String.Empty
             End If
@@ -638,7 +638,7 @@ Public Class OPSerializedInventoryManagement
             ' the last grid row.
             refreshBindData()
 
-            Me.grdSerializedInventoryItems.CurrentCell = Me.grdSerializedInventoryItems(1, Me.grdSerializedInventoryItems.RowCount - 1)
+            Me.grdSerializedInventoryItems.CurrentCell = Me.grdSerializedInventoryItems(colProductSerialNr.Index, Me.grdSerializedInventoryItems.RowCount - 1)
             Me.grdSerializedInventoryItems.BeginEdit(True)
             txtSerialNo.Text = String.Empty
         End If
@@ -874,13 +874,12 @@ Public Class OPSerializedInventoryManagement
             End If
         End If
 
-        ' Column 1 is the serial number and takes free text. Column 2 is Inv # and takes integers
-        ' only. Column 0 is the History link.
-        If TypeOf Me.grdSerializedInventoryItems.EditingControl Is TextBox AndAlso Me.grdSerializedInventoryItems.CurrentCell.ColumnIndex = 1 Then
+        ' The serial number takes free text, and Inv # takes integers only.
+        If TypeOf Me.grdSerializedInventoryItems.EditingControl Is TextBox AndAlso Me.grdSerializedInventoryItems.CurrentCell.ColumnIndex = Me.colProductSerialNr.Index Then
             Me.extBase.SetValueType(CType(Me.grdSerializedInventoryItems.EditingControl, TextBox), Infrastructure.Control.AcceptedType.None)
         End If
 
-        If TypeOf Me.grdSerializedInventoryItems.EditingControl Is TextBox AndAlso Me.grdSerializedInventoryItems.CurrentCell.ColumnIndex = 2 Then
+        If TypeOf Me.grdSerializedInventoryItems.EditingControl Is TextBox AndAlso Me.grdSerializedInventoryItems.CurrentCell.ColumnIndex = Me.colInv.Index Then
             Me.extBase.SetValueType(CType(Me.grdSerializedInventoryItems.EditingControl, TextBox), Infrastructure.Control.AcceptedType.Integer)
         End If
 
