@@ -138,9 +138,7 @@ Public Class OPSerializedInventoryHistoryPopup
 #Region "Button Click Events"
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        Dim validationValue As Boolean = _presenter.Validate(CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory))
-
-        If validationValue Then
+        If _presenter.Validate(CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory)) Then
 
             _presenter.OnCloseView()
 
@@ -153,7 +151,7 @@ Public Class OPSerializedInventoryHistoryPopup
         ' Validation runs only if a row is being edited. A new row is added only when the current
         ' row is valid.
         If Not itemHistory Is Nothing AndAlso grdItemHistory.RowEditing > -1 Then
-            grdItemHistory.RowValid = _presenter.Validate(CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory))
+            grdItemHistory.RowValid = _presenter.Validate(itemHistory)
         End If
 
         If grdItemHistory.RowValid Then
@@ -204,9 +202,7 @@ Public Class OPSerializedInventoryHistoryPopup
 
     Private Sub btnRemoveRow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveRow.Click
 
-        Dim DeleteConfirmation As Boolean = _presenter.GetDeleteConfirmation()
-
-        If (DeleteConfirmation) Then
+        If _presenter.GetDeleteConfirmation() Then
 
             Dim itemHistory As cSerializedInventoryItemHistory = CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory)
             Dim item As cSerializedInventoryItem = CType(bsSerializedInv.Current, cSerializedInventoryItem)
@@ -257,8 +253,7 @@ Public Class OPSerializedInventoryHistoryPopup
         If Not _presenter Is Nothing AndAlso _presenter.Data.cFilteredInventoryItemList.Count > 0 Then
             If Not bsSerItemHistory.Current Is Nothing AndAlso e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then
 
-                Dim validate As Boolean = _presenter.Validate(CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory))
-                grdItemHistory.RowValid = validate
+                grdItemHistory.RowValid = _presenter.Validate(CType(bsSerItemHistory.Current, cSerializedInventoryItemHistory))
             End If
         End If
     End Sub
@@ -288,12 +283,12 @@ Public Class OPSerializedInventoryHistoryPopup
         If grdItemHistory.Rows.Count > 0 Then
             For Each row As DataGridViewRow In grdItemHistory.Rows
                 ' Rows that carry a PersonID are locked completely.
-                row.ReadOnly = Not String.IsNullOrEmpty(CStr(row.DataGridView.Rows(row.Index).Cells(colPersonID.Name).Value))
+                row.ReadOnly = Not String.IsNullOrEmpty(CStr(row.Cells(colPersonID.Name).Value))
 
                 If Not String.IsNullOrEmpty(CStr(row.Cells(colTransactionType.Name).Value)) Then
                     ' A "new" transaction cannot be changed to another type.
                     If row.Cells(colTransactionType.Name).Value.trim.tolower = "new" Then
-                        grdItemHistory.Item(colTransactionType.Name, row.Index).ReadOnly = True
+                        row.Cells(colTransactionType.Name).ReadOnly = True
                     End If
                 End If
             Next

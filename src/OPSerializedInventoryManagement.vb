@@ -447,7 +447,7 @@ Public Class OPSerializedInventoryManagement
             GetFilteredData()
             extBase.SetRequired(lblClinic, True)
 
-            btnAddRow.Enabled = True And CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty
+            btnAddRow.Enabled = CType(Me.cboClinics.SelectedValue, Guid) <> System.Guid.Empty
             Me.setAccess(Me.cboLocalAgency.SelectedValue, Nothing)
             Me.cboClinics.Enabled = True
         Else
@@ -761,8 +761,6 @@ Public Class OPSerializedInventoryManagement
 
                         'Show the history pop-up for the selected record
                         _presenter.HistoryPopup()
-
-                        Dim _btnDesc As String = _btnSelected
 
                         ' After the pop-up, the filtered list is rebuilt. A serial number is
                         ' matched exactly here, without the % wildcard.

@@ -39,9 +39,8 @@ Public Class SerializedInvHistoryPopUpPresenter
             Dim myItem As [Interface].BusinessEntities.cSerializedInventoryItem = CType(WorkItem.State("SerializedInventory"), [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)?.cSelectedInventoryItemList.FirstOrDefault()
             _serInvID = CType(WorkItem.State("serializedInventoryId"), Guid)
 
-            Dim myEntity As [Interface].BusinessEntities.cSerializedInventoryItem
             If Not myItem Is Nothing AndAlso myItem.ID <> _serInvID Then
-                myItem = myEntity
+                myItem = Nothing
             End If
             Return myItem
         End Get
@@ -53,8 +52,7 @@ Public Class SerializedInvHistoryPopUpPresenter
     ''' </summary>
     ReadOnly Property CategoryEntity() As Infrastructure.Interface.BusinessEntities.ClientList(Of OperationController.Interface.BusinessEntities.cSerializedInventoryCategoryReadOnly)
         Get
-            Dim SerializedInvCategory As Infrastructure.Interface.BusinessEntities.ClientList(Of OperationController.Interface.BusinessEntities.cSerializedInventoryCategoryReadOnly) = _opControllerService.GetSerializedInventoryCategory(True, True)
-            Return SerializedInvCategory
+            Return _opControllerService.GetSerializedInventoryCategory(True, True)
         End Get
     End Property
 
@@ -113,9 +111,7 @@ Public Class SerializedInvHistoryPopUpPresenter
         If WorkItem.State("SerializedInventory") IsNot Nothing Then
             _SerInvDatasetEntity = CType(WorkItem.State("SerializedInventory"), [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)
         Else
-            Dim serializedInvEntity As TALMEBEX.Services.Operations.BusinessObjects.SerializedInventoryDatasetEntity
-            serializedInvEntity = _operationService.GetSerializedInventory()
-            _SerInvDatasetEntity = _translator.Translate(Of [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)(serializedInvEntity)
+            _SerInvDatasetEntity = _translator.Translate(Of [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)(_operationService.GetSerializedInventory())
         End If
 
         _serInvID = CType(WorkItem.State("serializedInventoryId"), Guid)
@@ -126,8 +122,7 @@ Public Class SerializedInvHistoryPopUpPresenter
         _SerInvDatasetEntity.cSelectedInventoryItemList = _SerInvDatasetEntity.cSerializedInventoryItemList.FindIntheList(myhash)
         ' With no match, the category, type and latest-modified fields are not filled in.
         If _SerInvDatasetEntity.cSelectedInventoryItemList.Count > 0 Then
-            Dim item As [Interface].BusinessEntities.cSerializedInventoryItem = _SerInvDatasetEntity.cSelectedInventoryItemList(0)
-            getCategoryType(item)
+            getCategoryType(_SerInvDatasetEntity.cSelectedInventoryItemList(0))
         End If
 
         View.bindData()
@@ -161,7 +156,7 @@ Public Class SerializedInvHistoryPopUpPresenter
             If SerializedHist.LocalModifiedDt > MaxModifiedDate Then
                 MaxModifiedDate = SerializedHist.LocalModifiedDt
                 item.LatestModifiedDt = SerializedHist.LocalModifiedDate
-                item.LatestModifiedUser = SerializedHist.ModifiedUserName()
+                item.LatestModifiedUser = SerializedHist.ModifiedUserName
             End If
         Next
     End Sub
@@ -172,7 +167,6 @@ Public Class SerializedInvHistoryPopUpPresenter
     Private Sub ClearErrorMessages()
         Dim errMessList As New Infrastructure.Interface.BusinessEntities.ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)
 
-        errMessList.Clear()
         If _strErrorMsg IsNot Nothing Then _strErrorMsg.Length = 0
         View.displayError(Nothing)
         RaiseEvent SendMessages(Me, New Infrastructure.Interface.EventArgs(Of Infrastructure.Interface.BusinessEntities.ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage))(errMessList))
@@ -189,18 +183,15 @@ Public Class SerializedInvHistoryPopUpPresenter
         myMessage.PublicErrorDc = String.Format(myMessage.PublicErrorDc, "Serialized Inventory History Record")
 
         Dim result As DialogResult = MessageBox.Show(myMessage.PublicErrorDc, "Delete Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-        Return CBool(result = DialogResult.Yes)
+        Return result = DialogResult.Yes
 
     End Function
 
     Public Function GetAccess(ByVal viewName As String, ByVal LAID As Nullable(Of System.Guid), ByVal clinicID As Nullable(Of System.Guid)) As Infrastructure.Interface.IUnitAccess
-        Dim opService As SecurityController.Interface.Services.ISecurityService
-        Dim res As Infrastructure.Interface.IUnitAccess
-        opService = WorkItem.Services.Get(Of SecurityController.Interface.Services.ISecurityService)(True)
+        Dim securityService As SecurityController.Interface.Services.ISecurityService = WorkItem.Services.Get(Of SecurityController.Interface.Services.ISecurityService)(True)
 
         ' Permission is always looked up under the "OP" module.
-        res = opService.GetUnitPermission("OP", viewName, LAID, clinicID)
-        Return res
+        Return securityService.GetUnitPermission("OP", viewName, LAID, clinicID)
     End Function
 
     ''' <summary>
@@ -262,7 +253,7 @@ Public Class SerializedInvHistoryPopUpPresenter
         If errorMessageList.Count <= 0 Then ClearErrorMessages()
         ' field holds only the last message's code and text, not every error.
         View.displayError(field)
-        _myWorkSpace.CanClose = CBool(errorMessageList.Count = 0)
+        _myWorkSpace.CanClose = errorMessageList.Count = 0
         Return _myWorkSpace.CanClose
     End Function
 
@@ -276,11 +267,7 @@ Public Class SerializedInvHistoryPopUpPresenter
         WorkItem.State("serializedInventoryId") = _serInvID
         WorkItem.State("SerializedInventory") = _SerInvDatasetEntity
         If TypeOf View Is IDisposable Then
-
-            Dim disposeView As IDisposable = CType(View, IDisposable)
-
-            disposeView.Dispose()
-
+            CType(View, IDisposable).Dispose()
         End If
         Me.Dispose()
     End Sub

@@ -297,8 +297,7 @@ Public Class SerializedInventoryPresenter
             If Not Me.WorkItem.State("SerializedInventory") Is Nothing Then
                 _SerInvDatasetEntity = CType(Me.WorkItem.State("SerializedInventory"), TALMEBEX.SerializedInv.Interface.BusinessEntities.cSerializedInventoryDatasetEntity)
             Else
-                Dim SerInvDatasetEntityList = _operationService.GetSerializedInventory
-                _SerInvDatasetEntity = _translator.Translate(Of TALMEBEX.SerializedInv.Interface.BusinessEntities.cSerializedInventoryDatasetEntity)(SerInvDatasetEntityList)
+                _SerInvDatasetEntity = _translator.Translate(Of TALMEBEX.SerializedInv.Interface.BusinessEntities.cSerializedInventoryDatasetEntity)(_operationService.GetSerializedInventory)
             End If
             ' Clinics must load before the loop, since GetFFID looks each item up in this
             ' list.
@@ -492,7 +491,6 @@ Public Class SerializedInventoryPresenter
     Public Function Validate(ByVal currentInvList As cSerializedInventoryItem, searchCriteria As String, search As Nullable(Of Boolean), clinicId As Nullable(Of Guid))
         Dim errormessageservice As ErrorMessageController.Interface.Services.IErrorMessageService = Me.WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)(True)
         Dim errorCollection = New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)()
-        Dim validationSuccess As Boolean = False
         ' The builder is rebuilt on every call, and Save refuses to run while it holds text. A
         ' failed Validate therefore blocks saving until a passing Validate or
         ' ClearErrorMessages empties it.
@@ -646,9 +644,7 @@ Public Class SerializedInventoryPresenter
         View.setFocus()
 
         Dim bSuccess As Boolean = True
-        Dim bSave As Boolean = False
-
-        bSave = _SerInvDatasetEntity.CheckIfSaveNeeded
+        Dim bSave As Boolean = _SerInvDatasetEntity.CheckIfSaveNeeded
 
         ' Unless a tree node was selected, the state keys are dropped on every close attempt,
         ' even one the user then cancels.
@@ -741,7 +737,6 @@ Public Class SerializedInventoryPresenter
 
     Public Sub ClearErrorMessages()
         Dim emptyErrorCollection = New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)()
-        emptyErrorCollection.Clear()
         If _strErrorMsg IsNot Nothing Then
             ' Emptying the builder lets Save run again. The empty list raised next clears the
             ' shown messages.
