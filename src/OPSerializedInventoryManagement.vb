@@ -287,7 +287,7 @@ Public Class OPSerializedInventoryManagement
     End Sub
 #End Region
 
-#Region "Populate Grid with the retrieved datalist 'cInventoryItemList' "
+#Region "Populate Grid with the retrieved datalist 'cSerializedInventoryItemList' "
     Private Sub GetFilteredData()
 
         btnCopy.Enabled = False
@@ -316,10 +316,10 @@ Public Class OPSerializedInventoryManagement
                         Dim theLength As Integer = Len(RTrim(txtSerialNo.Text)) - 1
                         Dim thePrefix As String = Strings.Left(RTrim(txtSerialNo.Text), theLength)
 
-                        For Each a_cinventoryItemList As cSerializedInventoryItem In _presenter.Data.cSerializedInventoryItemList
-                            If Len(RTrim(a_cinventoryItemList.ProductSerialNr)) >= theLength Then
-                                If Strings.Left(RTrim(a_cinventoryItemList.ProductSerialNr), theLength) = thePrefix Then
-                                    _presenter.Data.cFilteredInventoryItemList.Add(a_cinventoryItemList)
+                        For Each aInventoryItem As cSerializedInventoryItem In _presenter.Data.cSerializedInventoryItemList
+                            If Len(RTrim(aInventoryItem.ProductSerialNr)) >= theLength Then
+                                If Strings.Left(RTrim(aInventoryItem.ProductSerialNr), theLength) = thePrefix Then
+                                    _presenter.Data.cFilteredInventoryItemList.Add(aInventoryItem)
                                 End If
                             End If
                         Next
@@ -384,7 +384,6 @@ Public Class OPSerializedInventoryManagement
 
         Dim blist As New ClientList(Of cSerializedInventoryItem)
         Dim aitem As cSerializedInventoryItem
-        Dim atembitem As cSerializedInventoryItem
 
         Select Case _btnSelected
             Case rdoAll.Name
@@ -393,11 +392,11 @@ Public Class OPSerializedInventoryManagement
                 Next
 
             Case rdoInCirculation.Name
-                For Each atembitem In _presenter.Data.cSerializedInventoryItemList
+                For Each aitem In _presenter.Data.cSerializedInventoryItemList
                     ' Items with no status count as in circulation. The comparison is trimmed and
                     ' case-insensitive, so " Retired " is excluded.
-                    If atembitem.Status Is Nothing OrElse atembitem.Status.Trim().ToLowerInvariant() <> "retired" Then
-                        blist.Add(atembitem)
+                    If aitem.Status Is Nothing OrElse aitem.Status.Trim().ToLowerInvariant() <> "retired" Then
+                        blist.Add(aitem)
                     End If
                 Next
         End Select
@@ -418,10 +417,10 @@ Public Class OPSerializedInventoryManagement
         ' Adding is allowed only when both an agency and a clinic are given. When only a clinic is
         ' given, no branch runs and _unitaccess keeps its previous value.
         If (LAID.HasValue AndAlso LAID.Value <> Guid.Empty) AndAlso (clinicId.HasValue AndAlso clinicId.Value <> Guid.Empty) Then
-            _unitaccess = _presenter.Setsecurity(_unitName, LAID, clinicId)
+            _unitaccess = _presenter.GetUnitPermission(_unitName, LAID, clinicId)
             checkLocationAddable = True
         ElseIf (LAID.HasValue AndAlso LAID.Value <> Guid.Empty) AndAlso (Not clinicId.HasValue OrElse clinicId.Value = Guid.Empty) Then
-            _unitaccess = _presenter.Setsecurity(_unitName, LAID, Nothing)
+            _unitaccess = _presenter.GetUnitPermission(_unitName, LAID, Nothing)
         ElseIf (Not clinicId.HasValue OrElse clinicId.Value = Guid.Empty) AndAlso (Not LAID.HasValue OrElse LAID.Value = Guid.Empty) Then
             _unitaccess = Nothing
         End If
@@ -687,10 +686,10 @@ Public Class OPSerializedInventoryManagement
             Dim theLength As Integer = Len(RTrim(txtSerialNo.Text)) - 1
             Dim thePrefix As String = Strings.Left(RTrim(txtSerialNo.Text), theLength)
 
-            For Each a_cinventoryItemList As cSerializedInventoryItem In _presenter.Data.cSerializedInventoryItemList
-                If Len(RTrim(a_cinventoryItemList.ProductSerialNr)) >= theLength Then
-                    If Strings.Left(RTrim(a_cinventoryItemList.ProductSerialNr), theLength) = thePrefix Then
-                        flist.Add(a_cinventoryItemList)
+            For Each aInventoryItem As cSerializedInventoryItem In _presenter.Data.cSerializedInventoryItemList
+                If Len(RTrim(aInventoryItem.ProductSerialNr)) >= theLength Then
+                    If Strings.Left(RTrim(aInventoryItem.ProductSerialNr), theLength) = thePrefix Then
+                        flist.Add(aInventoryItem)
                     End If
                 End If
             Next
@@ -841,13 +840,13 @@ Public Class OPSerializedInventoryManagement
 
             ' The type editor lists the active types of the row's category. If that category is
             ' not among the active ones, the list is empty.
-            Dim acate_filteredlist As cSerializedInventoryCategoryReadOnly = _presenter.ActiveCategories.FindFirstInTheList(cate_hshTable)
+            Dim aCategory As cSerializedInventoryCategoryReadOnly = _presenter.ActiveCategories.FindFirstInTheList(cate_hshTable)
             Dim acbo As ComboBox = CType(Me.grdSerializedInventoryItems.EditingControl, ComboBox)
             acbo.DisplayMember = "Description"
             acbo.ValueMember = "ID"
 
-            If Not acate_filteredlist Is Nothing Then
-                acbo.DataSource = acate_filteredlist.cSerializedInventoryTypeReadOnlyList
+            If Not aCategory Is Nothing Then
+                acbo.DataSource = aCategory.cSerializedInventoryTypeReadOnlyList
                 acbo.SelectedValue = Me.grdSerializedInventoryItems.Rows(arowIndex).Cells(colType.Name).Value
             Else
                 acbo.DataSource = Nothing

@@ -34,7 +34,7 @@ Public Class SerializedInvHistoryPopUpPresenter
         End Get
     End Property
 
-    ReadOnly Property ItemList() As [Interface].BusinessEntities.cSerializedInventoryItem
+    ReadOnly Property SelectedItem() As [Interface].BusinessEntities.cSerializedInventoryItem
         Get
             Dim myItem As [Interface].BusinessEntities.cSerializedInventoryItem = CType(WorkItem.State("SerializedInventory"), [Interface].BusinessEntities.cSerializedInventoryDatasetEntity)?.cSelectedInventoryItemList.FirstOrDefault()
             _serInvID = CType(WorkItem.State("serializedInventoryId"), Guid)

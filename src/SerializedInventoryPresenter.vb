@@ -119,8 +119,8 @@ Public Class SerializedInventoryPresenter
             Select Case viewLevel
                 Case Infrastructure.Interface.Level.Self
 
-                    Dim laService As ILoginService = WorkItem.Services.Get(Of ILoginService)(True)
-                    Dim appSetting As cUserApplicationSettings = laService.GetUserApplicationSetting
+                    Dim loginService As ILoginService = WorkItem.Services.Get(Of ILoginService)(True)
+                    Dim appSetting As cUserApplicationSettings = loginService.GetUserApplicationSetting
                     list = New ClientList(Of cLocalAgency)
                     ' Self level lists only the user's own agency. If that agency is not
                     ' found, the list is empty.
@@ -142,8 +142,8 @@ Public Class SerializedInventoryPresenter
                     Select Case updateLevel
                         Case Infrastructure.Interface.Level.Self
 
-                            Dim laService As ILoginService = WorkItem.Services.Get(Of ILoginService)(True)
-                            Dim appSetting As cUserApplicationSettings = laService.GetUserApplicationSetting
+                            Dim loginService As ILoginService = WorkItem.Services.Get(Of ILoginService)(True)
+                            Dim appSetting As cUserApplicationSettings = loginService.GetUserApplicationSetting
                             list = New ClientList(Of cLocalAgency)
                             Dim selfLA As cLocalAgency = _laService.GetLocalAgency(appSetting.LAID)
                             If selfLA IsNot Nothing Then
@@ -323,7 +323,7 @@ Public Class SerializedInventoryPresenter
         End Try
     End Sub
 
-    Public Function Setsecurity(ByVal viewName As String, ByVal LAID As Nullable(Of Guid), ByVal clinicID As Nullable(Of Guid)) As IUnitAccess
+    Public Function GetUnitPermission(ByVal viewName As String, ByVal LAID As Nullable(Of Guid), ByVal clinicID As Nullable(Of Guid)) As IUnitAccess
         Dim oService As SecurityController.Interface.Services.ISecurityService = Me.WorkItem.Services.Get(Of SecurityController.Interface.Services.ISecurityService)(True)
         Return oService.GetUnitPermission(viewName, LAID, clinicID)
 
@@ -348,8 +348,8 @@ Public Class SerializedInventoryPresenter
     End Function
 
     Public Function GetApplicationSettings() As Infrastructure.Interface.BusinessEntities.cUserApplicationSettings
-        Dim laService As ILoginService = Me.WorkItem.Services.Get(Of ILoginService)(True)
-        Return laService.GetUserApplicationSetting()
+        Dim loginService As ILoginService = Me.WorkItem.Services.Get(Of ILoginService)(True)
+        Return loginService.GetUserApplicationSetting()
 
     End Function
 
@@ -488,7 +488,7 @@ Public Class SerializedInventoryPresenter
     ''' for duplicates and rule failures. Only Nothing reaches the clinic check, because both If
     ''' search and Not search treat Nothing as false.
     ''' </summary>
-    Public Function Validate(ByVal currentInvList As cSerializedInventoryItem, searchCriteria As String, search As Nullable(Of Boolean), clinicId As Nullable(Of Guid))
+    Public Function Validate(ByVal currentInvItem As cSerializedInventoryItem, searchCriteria As String, search As Nullable(Of Boolean), clinicId As Nullable(Of Guid))
         Dim errormessageservice As ErrorMessageController.Interface.Services.IErrorMessageService = Me.WorkItem.Services.Get(Of ErrorMessageController.Interface.Services.IErrorMessageService)(True)
         Dim errorCollection = New ClientList(Of ErrorMessageController.Interface.BusinessEntities.cErrorMessage)()
         ' The builder is rebuilt on every call, and Save refuses to run while it holds text. A
@@ -702,19 +702,19 @@ Public Class SerializedInventoryPresenter
             Else
                 ' ...and y is not null, compare the  
                 ' history date. 
-                Dim x1Val As Boolean = x.RecordedDt < y.RecordedDt
-                Dim x2Val As Boolean = y.RecordedDt < x.RecordedDt
+                Dim xRecordedEarlier As Boolean = x.RecordedDt < y.RecordedDt
+                Dim yRecordedEarlier As Boolean = y.RecordedDt < x.RecordedDt
 
-                Dim x3Val As Boolean = x.InsertDt < y.InsertDt
-                Dim x4Val As Boolean = y.InsertDt < x.InsertDt
+                Dim xInsertedEarlier As Boolean = x.InsertDt < y.InsertDt
+                Dim yInsertedEarlier As Boolean = y.InsertDt < x.InsertDt
 
-                If x1Val Then
+                If xRecordedEarlier Then
                     Return 1
-                ElseIf x2Val Then
+                ElseIf yRecordedEarlier Then
                     Return -1
-                ElseIf x3Val Then
+                ElseIf xInsertedEarlier Then
                     Return 1
-                ElseIf x4Val Then
+                ElseIf yInsertedEarlier Then
                     Return -1
                 Else
                     Return 0
