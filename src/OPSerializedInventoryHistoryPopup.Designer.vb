@@ -41,13 +41,13 @@ Partial Class OPSerializedInventoryHistoryPopup
         Me.colComment = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.lblSerialNumberValue = New System.Windows.Forms.Label()
         Me.lblSerialNumber = New System.Windows.Forms.Label()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblSerialNumberText = New System.Windows.Forms.Label()
         Me.lblType = New System.Windows.Forms.Label()
-        Me.Label3 = New System.Windows.Forms.Label()
+        Me.lblTypeText = New System.Windows.Forms.Label()
         Me.lblCategory = New System.Windows.Forms.Label()
         Me.btnClose = New System.Windows.Forms.Button()
         Me.extBase = New TALMEBEX.Infrastructure.Control.WICExtender(Me.components)
-        Me.Label2 = New System.Windows.Forms.Label()
+        Me.lblCategoryText = New System.Windows.Forms.Label()
         Me.lblErrorMsg = New System.Windows.Forms.Label()
         Me.hpHelp = New System.Windows.Forms.HelpProvider()
         Me.colRecordedDt = New TALMEBEX.Infrastructure.Control.DataGridViewDatePickerColumn()
@@ -232,18 +232,18 @@ Partial Class OPSerializedInventoryHistoryPopup
         Me.lblSerialNumber.Text = "Serial Number:"
         Me.lblSerialNumber.UseMnemonic = False
         '
-        'Label1
+        'lblSerialNumberText
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "ProductSerialNr", True))
-        Me.Label1.Location = New System.Drawing.Point(282, 8)
-        Me.Label1.Name = "Label1"
-        Me.extBase.SetNeverResize(Me.Label1, False)
-        Me.extBase.SetRequired(Me.Label1, False)
-        Me.Label1.Size = New System.Drawing.Size(38, 13)
-        Me.Label1.TabIndex = 85
-        Me.Label1.Text = "Label1"
-        Me.Label1.UseMnemonic = False
+        Me.lblSerialNumberText.AutoSize = True
+        Me.lblSerialNumberText.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "ProductSerialNr", True))
+        Me.lblSerialNumberText.Location = New System.Drawing.Point(282, 8)
+        Me.lblSerialNumberText.Name = "lblSerialNumberText"
+        Me.extBase.SetNeverResize(Me.lblSerialNumberText, False)
+        Me.extBase.SetRequired(Me.lblSerialNumberText, False)
+        Me.lblSerialNumberText.Size = New System.Drawing.Size(38, 13)
+        Me.lblSerialNumberText.TabIndex = 85
+        Me.lblSerialNumberText.Text = "Label1"
+        Me.lblSerialNumberText.UseMnemonic = False
         '
         'lblType
         '
@@ -257,18 +257,18 @@ Partial Class OPSerializedInventoryHistoryPopup
         Me.lblType.Text = "Type:"
         Me.lblType.UseMnemonic = False
         '
-        'Label3
+        'lblTypeText
         '
-        Me.Label3.AutoSize = True
-        Me.Label3.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "Type", True))
-        Me.Label3.Location = New System.Drawing.Point(281, 29)
-        Me.Label3.Name = "Label3"
-        Me.extBase.SetNeverResize(Me.Label3, False)
-        Me.extBase.SetRequired(Me.Label3, False)
-        Me.Label3.Size = New System.Drawing.Size(38, 13)
-        Me.Label3.TabIndex = 87
-        Me.Label3.Text = "Label3"
-        Me.Label3.UseMnemonic = False
+        Me.lblTypeText.AutoSize = True
+        Me.lblTypeText.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "Type", True))
+        Me.lblTypeText.Location = New System.Drawing.Point(281, 29)
+        Me.lblTypeText.Name = "lblTypeText"
+        Me.extBase.SetNeverResize(Me.lblTypeText, False)
+        Me.extBase.SetRequired(Me.lblTypeText, False)
+        Me.lblTypeText.Size = New System.Drawing.Size(38, 13)
+        Me.lblTypeText.TabIndex = 87
+        Me.lblTypeText.Text = "Label3"
+        Me.lblTypeText.UseMnemonic = False
         '
         'lblCategory
         '
@@ -294,18 +294,18 @@ Partial Class OPSerializedInventoryHistoryPopup
         'extBase
         '
         '
-        'Label2
+        'lblCategoryText
         '
-        Me.Label2.AutoSize = True
-        Me.Label2.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "Category", True))
-        Me.Label2.Location = New System.Drawing.Point(281, 51)
-        Me.Label2.Name = "Label2"
-        Me.extBase.SetNeverResize(Me.Label2, False)
-        Me.extBase.SetRequired(Me.Label2, False)
-        Me.Label2.Size = New System.Drawing.Size(38, 13)
-        Me.Label2.TabIndex = 89
-        Me.Label2.Text = "Label2"
-        Me.Label2.UseMnemonic = False
+        Me.lblCategoryText.AutoSize = True
+        Me.lblCategoryText.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsSerializedInv, "Category", True))
+        Me.lblCategoryText.Location = New System.Drawing.Point(281, 51)
+        Me.lblCategoryText.Name = "lblCategoryText"
+        Me.extBase.SetNeverResize(Me.lblCategoryText, False)
+        Me.extBase.SetRequired(Me.lblCategoryText, False)
+        Me.lblCategoryText.Size = New System.Drawing.Size(38, 13)
+        Me.lblCategoryText.TabIndex = 89
+        Me.lblCategoryText.Text = "Label2"
+        Me.lblCategoryText.UseMnemonic = False
         '
         'lblErrorMsg
         '
@@ -488,10 +488,10 @@ Partial Class OPSerializedInventoryHistoryPopup
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.ClientSize = New System.Drawing.Size(684, 407)
         Me.Controls.Add(Me.lblErrorMsg)
-        Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.lblCategoryText)
+        Me.Controls.Add(Me.lblTypeText)
         Me.Controls.Add(Me.lblCategory)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblSerialNumberText)
         Me.Controls.Add(Me.lblType)
         Me.Controls.Add(Me.lblSerialNumberValue)
         Me.Controls.Add(Me.btnClose)
@@ -514,10 +514,10 @@ Partial Class OPSerializedInventoryHistoryPopup
         Me.Controls.SetChildIndex(Me.btnClose, 0)
         Me.Controls.SetChildIndex(Me.lblSerialNumberValue, 0)
         Me.Controls.SetChildIndex(Me.lblType, 0)
-        Me.Controls.SetChildIndex(Me.Label1, 0)
+        Me.Controls.SetChildIndex(Me.lblSerialNumberText, 0)
         Me.Controls.SetChildIndex(Me.lblCategory, 0)
-        Me.Controls.SetChildIndex(Me.Label3, 0)
-        Me.Controls.SetChildIndex(Me.Label2, 0)
+        Me.Controls.SetChildIndex(Me.lblTypeText, 0)
+        Me.Controls.SetChildIndex(Me.lblCategoryText, 0)
         Me.Controls.SetChildIndex(Me.lblErrorMsg, 0)
         Me.Controls.SetChildIndex(Me.lblModifiedDate, 0)
         Me.Controls.SetChildIndex(Me.lblModifiedUser, 0)
@@ -538,13 +538,13 @@ Partial Class OPSerializedInventoryHistoryPopup
     Friend WithEvents lblItemHistory As System.Windows.Forms.Label
     Friend WithEvents lblSerialNumberValue As System.Windows.Forms.Label
     Friend WithEvents lblSerialNumber As System.Windows.Forms.Label
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblSerialNumberText As System.Windows.Forms.Label
     Friend WithEvents lblType As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lblTypeText As System.Windows.Forms.Label
     Friend WithEvents lblCategory As System.Windows.Forms.Label
     Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents extBase As TALMEBEX.Infrastructure.Control.WICExtender
-    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblCategoryText As System.Windows.Forms.Label
     Friend WithEvents bsSerializedInv As System.Windows.Forms.BindingSource
     Friend WithEvents bsSerItemHistory As System.Windows.Forms.BindingSource
     Friend WithEvents bsTransaction As System.Windows.Forms.BindingSource

@@ -135,7 +135,7 @@ Public Class JobTests
                             s.Choose("cboClinics", "0102")
                             Dim shown As New List(Of Object)
                             s.OpenHistory(0, Sub(window)
-                                                 shown.AddRange({"Label1", "Label2", "Label3", "lblModifiedUser", "lblModifiedDate"}.Select(Function(n) Session.Part(Of Label)(window, n).Text))
+                                                 shown.AddRange({"lblSerialNumberText", "lblCategoryText", "lblTypeText", "lblModifiedUser", "lblModifiedDate"}.Select(Function(n) Session.Part(Of Label)(window, n).Text))
                                                  Dim history As DataGridView = Session.Part(Of DataGridView)(window, "grdItemHistory")
                                                  shown.AddRange(history.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("colTransactionType").FormattedValue))
                                                  Session.Part(Of Button)(window, "btnClose").PerformClick()
