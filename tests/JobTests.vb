@@ -2,14 +2,14 @@ Imports System.Xml.Linq
 Imports Xunit
 
 ''' <summary>
-''' One test a job of shared/JOBS.md, through the shell stand-in and the module start.
+''' One test a job of the screen and its pop-up, through the shell stand-in and the module start.
 ''' </summary>
 Public Class JobTests
 
     Private Shared ReadOnly SN1001 As New Guid("5e000000-0000-0000-0000-000000000001")
 
     <Fact>
-    Public Sub J01_OpenAsksForAClinicThenShowsItsInventoryInCirculation()
+    Public Sub OpenAsksForAClinicThenShowsItsInventoryInCirculation()
         Session.Run(Sub()
                         Using s As New Session()
                             Assert.Equal(New String() {"Getting Serialized Inventory...", "Ready"}, s.Statuses.ToArray())
@@ -32,7 +32,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J02_FiltersByClinicStatusCategoryAndType()
+    Public Sub FiltersByClinicStatusCategoryAndType()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0102")
@@ -50,7 +50,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J03_SearchFindsTheExactSerialNumberInAnyClinic()
+    Public Sub SearchFindsTheExactSerialNumberInAnyClinic()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Find(Of TextBox)("txtSerialNo").Text = "SN-2002"
@@ -62,7 +62,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J04_AddRowTakesTheSelectionAndJoinsTheList()
+    Public Sub AddRowTakesTheSelectionAndJoinsTheList()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
@@ -81,7 +81,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J05_CopyAddsTheCurrentRowAsANewItem()
+    Public Sub CopyAddsTheCurrentRowAsANewItem()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0103")
@@ -96,7 +96,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J06_RetireRetiresTheShownItemsThatAreNotIssued()
+    Public Sub RetireRetiresTheShownItemsThatAreNotIssued()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
@@ -111,7 +111,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J07_ADuplicateSerialNumberIsReportedAndLocksTheFilters()
+    Public Sub ADuplicateSerialNumberIsReportedAndLocksTheFilters()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
@@ -129,7 +129,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J08_HistoryPopUpShowsTheItemAndItsHistory()
+    Public Sub HistoryPopUpShowsTheItemAndItsHistory()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0102")
@@ -146,7 +146,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J09_EditingHistoryValidatesAddedRowsAndRemovesStoredOnes()
+    Public Sub EditingHistoryValidatesAddedRowsAndRemovesStoredOnes()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0102")
@@ -171,7 +171,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_ClosingThePopUpBringsTheNewestEntryToTheScreen()
+    Public Sub ClosingThePopUpBringsTheNewestEntryToTheScreen()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
@@ -187,7 +187,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J11_SaveSendsTheChangeToTheOperationsServer()
+    Public Sub SaveSendsTheChangeToTheOperationsServer()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
@@ -205,7 +205,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J12_CloseAsksToSaveAndCancelKeepsTheScreen()
+    Public Sub CloseAsksToSaveAndCancelKeepsTheScreen()
         Session.Run(Sub()
                         Using s As New Session()
                             s.Choose("cboClinics", "0101")
